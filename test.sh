@@ -1,0 +1,32 @@
+#!/usr/bin/env bash
+# Builds every part in the build and runs all tests under Mono and Xvfb.
+# Installs what is missing first (Debian: mono-complete, xvfb, libgtk-3-0).
+set -euo pipefail
+cd "$(dirname "$0")"
+
+need=()
+command -v mono >/dev/null || need+=(mono-complete)
+command -v xvfb-run >/dev/null || need+=(xvfb)
+ldconfig -p | grep -q libgtk-3.so.0 || need+=(libgtk-3-0)
+if [ ${#need[@]} -gt 0 ]; then
+  apt-get update
+  DEBIAN_FRONTEND=noninteractive apt-get install -y mono-complete xvfb libgtk-3-0
+fi
+
+dotnet build MileVia.slnx -c Debug -nologo -v q
+
+export MONO_IOMAP=all
+status=0 passed=0 failed=0
+for dir in tests/*/bin/Debug/net48; do
+  dll="$dir/$(basename "$(dirname "$(dirname "$(dirname "$dir")")")").dll"
+  [ -f "$dll" ] || continue
+  xml="$(mktemp)"
+  (cd "$dir" && xvfb-run -a mono xunit.console.exe "$(basename "$dll")" -noshadow -xml "$xml") || status=1
+  p=$(grep -o 'passed="[0-9]*"' "$xml" | head -1 | grep -o '[0-9]*' || echo 0)
+  f=$(grep -o 'failed="[0-9]*"' "$xml" | head -1 | grep -o '[0-9]*' || echo 0)
+  passed=$((passed + p)) failed=$((failed + f))
+  rm -f "$xml"
+done
+echo "$passed passed, $failed failed"
+[ "$passed" -gt 0 ] || status=1
+exit $status
