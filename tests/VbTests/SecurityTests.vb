@@ -34,7 +34,7 @@ Public Class SecurityTests
 
     Private Shared Sub WriteConfig(file As String, config As String)
         Dim secret As String = New Encryption().Encrypt(config)
-        IO.File.WriteAllBytes(file, secret.Select(Function(c) CByte(AscW(c))).ToArray())
+        IO.File.WriteAllBytes(file, secret.Select(Function(c) CByte(Asc(c))).ToArray())
     End Sub
 
     <Fact>
