@@ -16,6 +16,15 @@ fi
 dotnet build MileVia.slnx -c Debug -nologo -v q
 
 export MONO_IOMAP=all
+# the SQL Server stand-in on a free port, with the schemas that ship with the parts; stopped on exit
+sqldata="$(mktemp -d)"
+schemas=()
+for f in */src/Schema/*.sql; do [ -f "$f" ] && schemas+=("$(basename "$f" .sql)=$PWD/$f"); done
+mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe --port 0 --data "$sqldata" "${schemas[@]}" > "$sqldata/server.log" 2>&1 &
+sqlpid=$!
+trap 'kill $sqlpid 2>/dev/null; rm -rf "$sqldata"' EXIT
+for _ in $(seq 100); do grep -q Listening "$sqldata/server.log" && break; sleep 0.1; done
+export SQLSERVER_PORT="$(grep -o '[0-9]*$' "$sqldata/server.log" | head -1)"
 status=0 passed=0 failed=0
 for dir in tests/*/bin/Debug/net48; do
   dll="$dir/$(basename "$(dirname "$(dirname "$(dirname "$dir")")")").dll"
