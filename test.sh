@@ -16,8 +16,10 @@ fi
 dotnet build MileVia.slnx -c Debug -nologo -v q
 
 export MONO_IOMAP=all
+# the tests' registry (Mono keeps it in files) stays in the temp folder too
 # the SQL Server stand-in on a free port, with the schemas that ship with the parts; stopped on exit
 sqldata="$(mktemp -d)"
+export MONO_REGISTRY_PATH="$sqldata/registry"
 schemas=()
 for f in */src/Schema/*.sql; do [ -f "$f" ] && schemas+=("$(basename "$f" .sql)=$PWD/$f"); done
 mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe --port 0 --data "$sqldata" "${schemas[@]}" > "$sqldata/server.log" 2>&1 &

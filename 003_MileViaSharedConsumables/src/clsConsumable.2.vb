@@ -68,6 +68,12 @@ Interface IConsumable
     Property TopLength() As Single
     Property TopHeight() As Single
 
+    Property NotchUL() As Boolean
+    Property NotchUR() As Boolean
+    Property NotchLL() As Boolean
+    Property NotchLR() As Boolean
+    Property Color() As String
+
 #End Region
 
 #Region "Functions/Methods"

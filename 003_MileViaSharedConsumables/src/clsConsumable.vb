@@ -131,6 +131,11 @@ Public Class clsConsumable
     Private m_sngTopWidth As Single
     Private m_sngTopLength As Single
     Private m_sngTopHeight As Single
+    Private m_bNotchUL As Boolean
+    Private m_bNotchUR As Boolean
+    Private m_bNotchLL As Boolean
+    Private m_bNotchLR As Boolean
+    Private m_sColor As String
 
     Public Property ConsumableID() As String Implements IConsumable.ConsumableID
         Get
@@ -463,6 +468,51 @@ Public Class clsConsumable
         End Set
     End Property
 
+    Public Property NotchUL() As Boolean Implements IConsumable.NotchUL
+        Get
+            Return m_bNotchUL
+        End Get
+        Set(ByVal Value As Boolean)
+            m_bNotchUL = Value
+        End Set
+    End Property
+
+    Public Property NotchUR() As Boolean Implements IConsumable.NotchUR
+        Get
+            Return m_bNotchUR
+        End Get
+        Set(ByVal Value As Boolean)
+            m_bNotchUR = Value
+        End Set
+    End Property
+
+    Public Property NotchLL() As Boolean Implements IConsumable.NotchLL
+        Get
+            Return m_bNotchLL
+        End Get
+        Set(ByVal Value As Boolean)
+            m_bNotchLL = Value
+        End Set
+    End Property
+
+    Public Property NotchLR() As Boolean Implements IConsumable.NotchLR
+        Get
+            Return m_bNotchLR
+        End Get
+        Set(ByVal Value As Boolean)
+            m_bNotchLR = Value
+        End Set
+    End Property
+
+    Public Property Color() As String Implements IConsumable.Color
+        Get
+            Return m_sColor
+        End Get
+        Set(ByVal Value As String)
+            m_sColor = Value
+        End Set
+    End Property
+
 #End Region
 
     Public Function GetCategoryAsEnum() As enumConsumableCategory Implements IConsumable.GetCategoryAsEnum
@@ -762,6 +812,11 @@ Public Class clsConsumable
         Me.TopWidth = aConsumable.TopWidth
         Me.TopLength = aConsumable.TopLength
         Me.TopHeight = aConsumable.TopHeight
+        Me.NotchUL = aConsumable.NotchUL
+        Me.NotchUR = aConsumable.NotchUR
+        Me.NotchLL = aConsumable.NotchLL
+        Me.NotchLR = aConsumable.NotchLR
+        Me.Color = aConsumable.Color
     End Sub
 
 End Class

@@ -57,6 +57,11 @@ Imports System.Runtime.InteropServices
         Consumable.TopWidth = CSng(row("rTopWidth").ToString)
         Consumable.TopLength = CSng(row("rTopLength").ToString)
         Consumable.TopHeight = CSng(row("rTopHeight").ToString)
+        Consumable.NotchUL = CBool(row("bNotchUL").ToString)
+        Consumable.NotchUR = CBool(row("bNotchUR").ToString)
+        Consumable.NotchLL = CBool(row("bNotchLL").ToString)
+        Consumable.NotchLR = CBool(row("bNotchLR").ToString)
+        Consumable.Color = row("vchColor").ToString
     End Sub
     Private Sub Copy_Accessory_Record_To_Type(ByRef row As DataRow, ByRef Accessory As clsAccessory)
         Accessory.AccessoryID = row("AccessoryID").ToString

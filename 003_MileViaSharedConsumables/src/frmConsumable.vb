@@ -163,8 +163,8 @@ Friend Class frmConsumable
             Call Calculate_Volume_and_dVdH_forReservoir((width), (length), fHeight, fVolume, fdVdH)
             ' The reservoir volume is divided by 1000 for the label captioned in ml. The well
             ' labels below are written on this path too.
-            lblReservoirVolume.Text = String.Format(CStr(fVolume / 1000), c_sDimensionsFormat)
-            lblReservoirdVdHFactor.Text = String.Format(CStr(fdVdH * 1000), c_sDimensionsFormat)
+            lblReservoirVolume.Text = Format(fVolume / 1000, c_sDimensionsFormat)
+            lblReservoirdVdHFactor.Text = Format(fdVdH, c_sDimensionsFormat)
         Else
             ' No? compute volume and dVdH for one of wells on this consumable
             Dim fDiameter As Single
@@ -204,8 +204,8 @@ Friend Class frmConsumable
                     End Select
             End Select
         End If
-        lblWellVolume.Text = String.Format(CStr(fVolume), c_sDimensionsFormat)
-        lbldVdHFactor.Text = String.Format(CStr(fdVdH), c_sDimensionsFormat)
+        lblWellVolume.Text = Format(fVolume, c_sDimensionsFormat)
+        lbldVdHFactor.Text = Format(fdVdH, c_sDimensionsFormat)
         Exit Sub
 ErrHandler:
         ' On any conversion failure only the well labels are reset to 0; the reservoir labels keep
@@ -456,14 +456,14 @@ ErrHandler:
             End If
             ' Category defaults fill length, width and height only for fields not marked edited.
             If bHeightEdited = False Then
-                txtDimensions(2).Text = String.Format(rsTmpCategories.Item("rDefaultHeight").ToString, c_sDimensionsFormat)
+                txtDimensions(2).Text = Format(rsTmpCategories.Item("rDefaultHeight"), c_sDimensionsFormat)
             End If
             If bWidthEdited = False Then
-                txtDimensions(1).Text = String.Format(rsTmpCategories.Item("rDefaultWidth").ToString, c_sDimensionsFormat)
+                txtDimensions(1).Text = Format(rsTmpCategories.Item("rDefaultWidth"), c_sDimensionsFormat)
             End If
 
             If bLengthEdited = False Then
-                txtDimensions(0).Text = String.Format(rsTmpCategories.Item("rDefaultLength").ToString, c_sDimensionsFormat)
+                txtDimensions(0).Text = Format(rsTmpCategories.Item("rDefaultLength"), c_sDimensionsFormat)
             End If
         End If
 
@@ -538,14 +538,14 @@ ErrHandler:
         End If
 
         Dim rsTmpDensities As DataRow = rsDensities.Rows(cboDensity.SelectedIndex)
-        lblRowPitch.Text = String.Format(rsTmpDensities.Item("rRowPitch").ToString, c_sDimensionsFormat)
-        lblColumnPitch.Text = String.Format(rsTmpDensities.Item("rColumnPitch").ToString, c_sDimensionsFormat)
+        lblRowPitch.Text = Format(rsTmpDensities.Item("rRowPitch"), c_sDimensionsFormat)
+        lblColumnPitch.Text = Format(rsTmpDensities.Item("rColumnPitch"), c_sDimensionsFormat)
         ' Offsets take density defaults only while the user has not typed in them.
         If bRowOffsetEdited = False Then
-            txtDimensions(6).Text = String.Format(rsTmpDensities.Item("rDefaultRowOffset").ToString, c_sDimensionsFormat)
+            txtDimensions(6).Text = Format(rsTmpDensities.Item("rDefaultRowOffset"), c_sDimensionsFormat)
         End If
         If bColumnOffsetEdited = False Then
-            txtDimensions(5).Text = String.Format(rsTmpDensities.Item("rDefaultcolumnOffset").ToString, c_sDimensionsFormat)
+            txtDimensions(5).Text = Format(rsTmpDensities.Item("rDefaultcolumnOffset"), c_sDimensionsFormat)
         End If
         ' If density = 1, then set default values for wells shapes and bottom shapes
         If cboDensity.SelectedIndex = 0 Then
@@ -716,7 +716,7 @@ err_Handler:
                     Cancel = True
                     GoTo EventExitSub
                 End If
-                .Text = String.Format(CStr(CSng(.Text)), c_sDimensionsFormat)
+                .Text = Format(CSng(.Text), c_sDimensionsFormat)
                 ' Only diameter and well height trigger a recalculation; reservoir length and
                 ' width are read at the next one.
                 If Index = 7 Or Index = 8 Then

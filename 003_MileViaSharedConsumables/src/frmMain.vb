@@ -135,7 +135,7 @@ Public Class frmMain
 
         ' The permission check runs before SetStatus, so a login entry is written only after it
         ' passes.
-        If istSecurityProvider.CanUserContinue(Me, ValidationPoint.eEditAddRemove, True) Then
+        If istSecurityProvider.CanUserContinue(Me, ValidationPoint.vpModifyConsumable, True) Then
 
             Call SetStatus()
 
@@ -160,7 +160,7 @@ Public Class frmMain
 
 		Dim frmConsumableX As New frmConsumable
 
-        If istSecurityProvider.CanUserContinue(Me, ValidationPoint.eEditAddRemove, True) Then
+        If istSecurityProvider.CanUserContinue(Me, ValidationPoint.vpModifyConsumable, True) Then
 
             Call SetStatus()
 
@@ -183,7 +183,7 @@ Public Class frmMain
 
         Dim frmConsumableX As New frmConsumable
 
-        If istSecurityProvider.CanUserContinue(Me, ValidationPoint.eEditAddRemove, True) Then
+        If istSecurityProvider.CanUserContinue(Me, ValidationPoint.vpModifyConsumable, True) Then
 
             Call SetStatus()
 
@@ -204,7 +204,7 @@ Public Class frmMain
             Exit Sub
         End If
 
-        If istSecurityProvider.CanUserContinue(Me, ValidationPoint.eEditAddRemove, True) Then
+        If istSecurityProvider.CanUserContinue(Me, ValidationPoint.vpModifyConsumable, True) Then
 
             Call SetStatus()
 

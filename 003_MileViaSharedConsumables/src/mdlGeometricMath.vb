@@ -96,7 +96,7 @@ Module mdlGeometricMath
 
 NoHeight:
         Volume = lngVolume
-        dVdH = sngH / lngVolume
+        dVdH = lngVolume / sngH
 
     End Sub
 End Module

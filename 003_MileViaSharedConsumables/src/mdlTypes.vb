@@ -35,6 +35,10 @@ Module mdlTypes
 #End Region
 
 #Region "Common Routines"
+    Public Sub Main()
+        Application.Run(istMainForm)
+    End Sub
+
     ''' <summary>
     ''' This shows the global Err description with the exclamation icon (48).
     ''' </summary>

@@ -91,7 +91,7 @@ namespace SqlServerStandIn
                 {
                     string body = Regex.Replace(m.Groups[4].Value.Trim(), @"^BEGIN\b(.*)\bEND\s*;?$", "$1", RegexOptions.Singleline | RegexOptions.IgnoreCase);
                     Run(c, "INSERT OR REPLACE INTO __procs (name, params, body) VALUES (@n, @p, @b)",
-                        new Dictionary<string, object> { { "@n", Unqualify(m.Groups[2].Value) }, { "@p", m.Groups[3].Value.Trim().TrimStart('(').TrimEnd(')') }, { "@b", body } });
+                        new Dictionary<string, object> { { "@n", Unqualify(m.Groups[2].Value) }, { "@p", Regex.Replace(m.Groups[3].Value.Trim(), @"^\((.*)\)$", "$1", RegexOptions.Singleline) }, { "@b", body } });
                     return new List<Result>();
                 }
                 var results = new List<Result>();

@@ -1,0 +1,37 @@
+Imports Microsoft.Win32
+Imports MileVia.Shared.Encryption
+
+''' <summary>
+''' Points 003 at the SQL stand-in that test.sh started (port in SQLSERVER_PORT) through the registry
+''' values its clsDBInterface reads, as start-consumables.sh does, and names the sign-in accounts.
+''' </summary>
+Friend Module ConsumablesDatabase
+    Private prepared As Boolean
+
+    Friend Sub Prepare()
+        If prepared Then Return
+        Dim port As String = Environment.GetEnvironmentVariable("SQLSERVER_PORT")
+        Assert.False(String.IsNullOrEmpty(port), "SQLSERVER_PORT is not set: run the tests through test.sh")
+        Dim enc As New Encryption
+        Dim values As New Dictionary(Of String, Dictionary(Of String, String)) From {
+            {"Software\DalroVia\Consumables", New Dictionary(Of String, String) From {{"DSN", "Consumables"}}},
+            {"Software\ODBC\ODBC.INI\Consumables", New Dictionary(Of String, String) From {{"Server", "127.0.0.1," & port}, {"Database", "Consumables"}}},
+            {"Software\SECURE\DalroVia\Consumables\Database", New Dictionary(Of String, String) From {{"LoginName", enc.Encrypt("consumables")}, {"Password", enc.Encrypt("consumables")}}}}
+        For Each key In values
+            Using k As RegistryKey = Registry.LocalMachine.CreateSubKey(key.Key)
+                For Each v In key.Value
+                    k.SetValue(v.Key, v.Value)
+                Next
+            End Using
+        Next
+        PrepareAccounts()
+        prepared = True
+    End Sub
+
+    ''' <summary>alice is in "Consumables Administrators", bob is not.</summary>
+    Friend Sub PrepareAccounts()
+        Dim accounts As String = IO.Path.Combine(IO.Path.GetTempPath(), "vbtests-accounts.txt")
+        IO.File.WriteAllText(accounts, "alice: Users, Consumables Administrators" & vbLf & "bob: Users" & vbLf)
+        Environment.SetEnvironmentVariable(MileVia.Shared.LoginDialog.LoginModule.AccountsFileSetting, accounts)
+    End Sub
+End Module
