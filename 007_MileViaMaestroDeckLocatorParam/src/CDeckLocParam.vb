@@ -240,7 +240,7 @@ Public Class CDeckLocParam
                ' The two-element buffers only receive detail about the difference and are
                ' discarded; only the overall result is used.
                enumResult = AssociatedVariable.CompareTo(roDeckLocParam.AssociatedVariable, strData1, strData2, DifferenceField)
-               If enumResult = enumVariableComparison.eVC_Same Then
+               If enumResult = enumVariableComparison.SAME_VARIABLE Then
                    Return True
                Else
                    Return False

@@ -1938,7 +1938,7 @@ Public NotInheritable Class Maestro
     End Sub
 
     Public Sub NGS_TellAlarmManagerToUsePopups()
-        Me.AlarmManagerMode = MileVia.VSTA.MaestroMacroHost.Application.eAlarmManagerMode.ModalPopups
+        Me.AlarmManagerMode = MileVia.VSTA.MaestroMacroHost.Application.eAlarmManagerMode.ePopup
     End Sub
 
 #End Region
