@@ -16,6 +16,17 @@ fi
 dotnet build MileVia.slnx -c Debug -nologo -v q
 
 export MONO_IOMAP=all
+# Mono's WinForms reads desktop colours through GTK 2 unless the session is KDE; OpenCV (001's vision,
+# through stubs/Emgu.CV) brings GTK 3, and the two cannot share a process
+export DESKTOP_SESSION=kde
+# 001's template images, where the code looks for them (CommonApplicationData is /usr/share under Mono)
+mkdir -p /usr/share/DalroVia/NGS/VisionFiles
+cp 001_DeckConfirmation/src/VisionFiles/*.jpg /usr/share/DalroVia/NGS/VisionFiles/
+notrait=()
+if [ "$(uname -m)" != x86_64 ]; then
+  echo "Skipping the vision tests: OpenCvSharp4's native runtime is served for x86-64 Linux only, this machine is $(uname -m)"
+  notrait=(-notrait Category=Vision)
+fi
 # the tests' registry (Mono keeps it in files) stays in the temp folder too
 # the SQL Server stand-in on a free port, with the schemas that ship with the parts; stopped on exit
 sqldata="$(mktemp -d)"
@@ -32,7 +43,7 @@ for dir in tests/*/bin/Debug/net48; do
   dll="$dir/$(basename "$(dirname "$(dirname "$(dirname "$dir")")")").dll"
   [ -f "$dll" ] || continue
   xml="$(mktemp)"
-  (cd "$dir" && xvfb-run -a mono xunit.console.exe "$(basename "$dll")" -noshadow -xml "$xml") || status=1
+  (cd "$dir" && xvfb-run -a mono xunit.console.exe "$(basename "$dll")" -noshadow "${notrait[@]}" -xml "$xml") || status=1
   p=$(grep -o 'passed="[0-9]*"' "$xml" | head -1 | grep -o '[0-9]*' || echo 0)
   f=$(grep -o 'failed="[0-9]*"' "$xml" | head -1 | grep -o '[0-9]*' || echo 0)
   passed=$((passed + p)) failed=$((failed + f))

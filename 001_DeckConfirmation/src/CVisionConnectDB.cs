@@ -55,7 +55,7 @@ namespace DeckConfirmation
             {
                 if (m_DBConn == null)
                 {
-                    m_DBConn = new SqlConnection();
+                    m_DBConn = new SqlConnection(Properties.Settings.Default.SQLDBConn);
                 }
 
                 m_DBConn.Open();

@@ -357,7 +357,9 @@ namespace DeckConfirmation
                     // Average throws InvalidOperationException if no box passed the squareness
                     // test.
                     double Average = AreaList.Average();
-                    for (int i = 0; i < AreaList.Count; ++i)
+                    // Walks backwards so a removal does not skip the next box; AreaList and finalRects
+                    // stay parallel.
+                    for (int i = AreaList.Count - 1; i >= 0; --i)
                     {
                         // Deep-well circle plates only drop small outliers below half the average.
                         // Other types keep areas from 0.5 to 1.3 times the average, so an average
@@ -367,14 +369,14 @@ namespace DeckConfirmation
                             if (AreaList[i] < (Average * .5))
                             {
                                 AreaList.RemoveAt(i);
-                                rectList.RemoveAt(i);
+                                finalRects.RemoveAt(i);
                             }
                         } else
                         {
                             if ((AreaList[i] > (Average * 1.3)) || (AreaList[i] < (Average * .5)))
                             {
                                 AreaList.RemoveAt(i);
-                                rectList.RemoveAt(i);
+                                finalRects.RemoveAt(i);
                             }
                         }
                     }

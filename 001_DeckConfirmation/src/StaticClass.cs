@@ -89,6 +89,19 @@ namespace DeckConfirmation
         public const string FEATURE_DESIGNATION_HEIGHT384 = "Height";
 
         public const int WHITE_THRESHOLD_VALUE = 200;
+
+        /// <summary>
+        /// Result slots of the four image quadrants (image origin at the left top). The camera image
+        /// is upside down to the operator, so the slots read lower-right, upper-right, lower-left,
+        /// upper-left in the operator's view.
+        /// </summary>
+        public enum LeftTopOrigin
+        {
+            quad1 = 0,  // image upper left
+            quad3 = 1,  // image lower left
+            quad2 = 2,  // image upper right
+            quad4 = 3,  // image lower right
+        }
         public static double GetTWW() { return TIP_WELL_WIDTH; }
 
         public static string GetPlateWellImage()

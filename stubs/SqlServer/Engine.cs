@@ -52,14 +52,15 @@ namespace SqlServerStandIn
             Directory.CreateDirectory(dataFolder);
         }
 
-        /// <summary>Creates the catalog when its file is new and runs its schema script (T-SQL, batches split on GO).</summary>
-        public void CreateCatalog(string name, string script)
+        /// <summary>Creates the catalog when its file is new and runs its schema scripts (T-SQL, batches split on GO).</summary>
+        public void CreateCatalog(string name, IEnumerable<string> scripts)
         {
             string file = Path.Combine(dataFolder, name + ".sqlite");
             if (File.Exists(file)) return;
             OpenCatalog(name);
-            foreach (string batch in Regex.Split(File.ReadAllText(script), @"^\s*GO\s*$", RegexOptions.Multiline | RegexOptions.IgnoreCase))
-                if (batch.Trim().Length > 0) ExecuteBatch(name, batch, new List<SqlValue>());
+            foreach (string script in scripts)
+                foreach (string batch in Regex.Split(File.ReadAllText(script), @"^\s*GO\s*$", RegexOptions.Multiline | RegexOptions.IgnoreCase))
+                    if (batch.Trim().Length > 0) ExecuteBatch(name, batch, new List<SqlValue>());
         }
 
         public SqliteConnection OpenCatalog(string name)

@@ -6,8 +6,9 @@
 // Usage: SqlServer.exe [--port N] [--data FOLDER] [Catalog=script.sql ...]
 //   --port  port to listen on (default 1433; 0 takes a free one); --data  folder of the catalogs
 //   (default ./sqldata). Each Catalog=script names a T-SQL script (batches split on GO) that is run
-//   when that catalog's file is first created. The first line printed is "Listening on 127.0.0.1:PORT".
+//   when that catalog's file is first created; a catalog may have several. The first line printed is "Listening on 127.0.0.1:PORT".
 using System;
+using System.Linq;
 using System.Net;
 using System.Net.Sockets;
 using System.Threading;
@@ -29,7 +30,7 @@ namespace SqlServerStandIn
                 else { Console.Error.WriteLine("usage: SqlServer.exe [--port N] [--data FOLDER] [Catalog=script.sql ...]"); return 2; }
             }
             var engine = new Engine(data);
-            foreach (var s in scripts) engine.CreateCatalog(s[0], s[1]);
+            foreach (var catalog in scripts.GroupBy(s => s[0], StringComparer.OrdinalIgnoreCase)) engine.CreateCatalog(catalog.Key, catalog.Select(s => s[1]));
             var listener = new TcpListener(IPAddress.Loopback, port);
             listener.Start();
             Console.WriteLine("Listening on 127.0.0.1:" + ((IPEndPoint)listener.LocalEndpoint).Port);
