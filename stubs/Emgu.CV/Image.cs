@@ -96,13 +96,12 @@ namespace Emgu.CV
 
         public Image(int width, int height) { mat = new Mat(height, width, MatType.CV_8UC(Channels), Scalar.All(0)); }
 
+        /// <summary>Reads an image file through System.Drawing (OpenCV's own JPEG codec clashes with the system's libjpeg in one process).</summary>
         public Image(string fileName)
         {
-            // paths written with '\' (as the callers do) are handed to OpenCV with this system's separator
-            fileName = fileName.Replace('\\', System.IO.Path.DirectorySeparatorChar);
-            Mat read = Cv2.ImRead(fileName, Channels == 1 ? ImreadModes.Grayscale : ImreadModes.Color);
-            if (read.Empty()) throw new ArgumentException("Unable to read the image file " + fileName);
-            mat = FromBgrOrGray(read, typeof(TColor).Name);
+            // paths written with '\' (as the callers do) are read with this system's separator
+            using (var bitmap = new Bitmap(fileName.Replace('\\', System.IO.Path.DirectorySeparatorChar)))
+                mat = FromBgrOrGray(BitmapToBgr(bitmap), typeof(TColor).Name);
         }
 
         public Image(Bitmap bitmap)
@@ -274,10 +273,15 @@ namespace Emgu.CV
                 .Select(l => new LineSegment2D(new Point(l.P1.X, l.P1.Y), new Point(l.P2.X, l.P2.Y))).ToArray()).ToArray();
         }
 
+        /// <summary>
+        /// Emgu 2.4 (OpenCV 2.4) let each edge point vote about dp times into an accumulator cell, as it
+        /// stepped a pixel at a time through cells dp pixels wide; OpenCV 4 steps a cell at a time, so
+        /// the same threshold is handed on divided by dp.
+        /// </summary>
         public CircleF[][] HoughCircles(TColor cannyThreshold, TColor accumulatorThreshold, double dp, double minDist, int minRadius, int maxRadius)
         {
             return Cv2.Split(View).Select(p => Cv2.HoughCircles(p, HoughModes.Gradient, dp, minDist, cannyThreshold.MCvScalar.v0,
-                Math.Max(1, accumulatorThreshold.MCvScalar.v0), minRadius, maxRadius)
+                Math.Max(1, accumulatorThreshold.MCvScalar.v0 / Math.Max(1, dp)), minRadius, maxRadius)
                 .Select(c => new CircleF(new PointF(c.Center.X, c.Center.Y), c.Radius)).ToArray()).ToArray();
         }
 
