@@ -99,5 +99,30 @@ namespace CsTests
             VisionSupport.UseFrames(Plate96(false));
             Assert.Equal(-1, notch.Run(true, StaticClass.PLATE_96, 0, 99, null, 1));
         }
+    
+        [Fact]
+        public void RecognisesTheConsumableOfEachQuadrant()
+        {
+            var plate = new Bgr(200, 130, 110);
+            var well = new Bgr(90, 60, 50);
+            Image<Bgr, byte> frame = VisionSupport.Plain(new Bgr(80, 80, 80));
+            frame.Draw(new Rectangle(0, 0, 330, 250), plate, -1);                      // upper left: 96 plate
+            Circles(frame, new Point(30, 30), 6, 9, 32, 19, well);
+            frame.Draw(new Rectangle(0, 230, 330, 250), plate, -1);                    // lower left: 384 plate
+            Circles(frame, new Point(25, 265), 10, 14, 20, 13, well);
+            frame.Draw(new Rectangle(310, 230, 330, 250), plate, -1);                  // lower right: tip box
+            Circles(frame, new Point(350, 270), 6, 8, 36, 30, well);
+            VisionSupport.UseFrames(frame);                                            // upper right: empty deck
+
+            var rec = new RecFour();
+            rec.Init(new ValueClass());
+            string clear = StaticClass.EXPECTED_COLOR_CLEAR;
+            rec.SetExpectedData(StaticClass.PLATE_96, StaticClass.PLATE_384, StaticClass.PLATE_96, StaticClass.TIPBOX, clear, clear, clear, clear);
+            var details = new RecFourDeckDetails(Enumerable.Repeat("PlateLocator", 4).ToArray(), new[] { 1, 1, 1, 1 }, new bool[4]);
+            double[] found = rec.Run(true, 99, null, details);
+            // slots by StaticClass.LeftTopOrigin: image upper left, lower left, upper right, lower right
+            Assert.Equal(new[] { StaticClass.PLATE_96_1, StaticClass.PLATE_384, StaticClass.NO_CONSUMABLE, StaticClass.TIPBOX }, found);
+            Assert.NotNull(rec.getDiagnose().userImage[(int)StaticClass.LeftTopOrigin.quad4]);
+        }
     }
 }
