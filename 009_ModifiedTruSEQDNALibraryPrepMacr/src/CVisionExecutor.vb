@@ -729,10 +729,10 @@ Public Class CVisionExecutor
             If _notchResult.Contains(WRONG_NOTCH_ORIENTATION) Then
                 isVisionFeatureBad = True
             End If
-            Dim uImage As System.Drawing.Bitmap = Nothing
-            Dim lImage As System.Drawing.Bitmap = Nothing
-            Dim rImage As System.Drawing.Bitmap = Nothing
-            Dim orgImage As System.Drawing.Bitmap = Nothing
+            Dim uImage As Image(Of Emgu.CV.Structure.Bgr, Byte) = Nothing
+            Dim lImage As Image(Of Emgu.CV.Structure.Bgr, Byte) = Nothing
+            Dim rImage As Image(Of Emgu.CV.Structure.Bgr, Byte) = Nothing
+            Dim orgImage As Image(Of Emgu.CV.Structure.Bgr, Byte) = Nothing
 
             ' With four diagnostic images they are stored in reverse index order. With only one,
             ' userImage(0) goes in as uImage and the others stay Nothing.
@@ -777,7 +777,7 @@ Public Class CVisionExecutor
 
             db = New CVisionConnectDB
 
-            Dim rgbImage As System.Drawing.Bitmap = tipDiagnose.rgbImage.Copy()
+            Dim rgbImage As Image(Of Emgu.CV.Structure.Bgr, Byte) = tipDiagnose.rgbImage.Copy()
             ' Each logged row gets a new Guid, so repeating a store call adds a row rather than
             ' replacing one.
             vfd = New CVisionFeature("Tip", deckLocation, expectedValues, Nothing, _visionErrorInTipDetection, tipDiagnose, rgbImage)
@@ -810,7 +810,7 @@ Public Class CVisionExecutor
             If _rr.errors(0) = True Then
                 isVisionFeatureBad = True
             End If
-            Dim uImage As System.Drawing.Bitmap = heightDiagnose.userImage.Copy()
+            Dim uImage As Image(Of Emgu.CV.Structure.Bgr, Byte) = heightDiagnose.userImage.Copy()
 
             ' Stored as "expected,measured" with a comma, unlike the "|" used by the other
             ' features. Maestro is queried again here.

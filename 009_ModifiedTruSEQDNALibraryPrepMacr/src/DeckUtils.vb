@@ -104,7 +104,7 @@ Public Module DeckUtils
     ''' </summary>
     Public Function GetMasterConsumable(ByRef Name As String) As clsConsumable
         GetMasterConsumable = Nothing
-        For iCursor As Int16 = 1 To UBound(_MasterConsumablesList, 1) - 1
+        For iCursor As Int16 = 1 To UBound(_MasterConsumablesList, 1)
             If _MasterConsumablesList(iCursor).ConsumableName = Name Then
                 GetMasterConsumable = _MasterConsumablesList(iCursor)
             End If

@@ -123,7 +123,7 @@ Public NotInheritable Class Maestro
     Private _currentConsumableName As String
     Private _currentConsumableCategory As String
     Private _consumablesManager As CConsumablesManager
-    Private _visionFeatureResults As Collection
+    Private _visionFeatureResults As Microsoft.VisualBasic.Collection
     Private _brightness As Integer
 
     '------------------------------------------------------------------------------------------------------
@@ -459,7 +459,7 @@ Public NotInheritable Class Maestro
         i = 1
         ' There is no early exit, so when several entries share the name the last one scanned is
         ' returned. No match returns Nothing.
-        For Loop1 = i To UBound(Me.m_MasterConsumablesList) - 1
+        For Loop1 = i To UBound(Me.m_MasterConsumablesList)
             If Me.m_MasterConsumablesList(Loop1).ConsumableName = Name Then
                 deckMaterial = Me.m_MasterConsumablesList(Loop1)
             End If
@@ -2010,7 +2010,7 @@ Public NotInheritable Class Maestro
     End Sub
 
     Private Sub StartIncubationTime()
-        Dim dtime As New LEXdlg_Delay_Time_dialog()
+        Dim dtime As New DlgDelayTime()
         Try
             ' set Time remaining and Title String
             dtime.TimeRemain = CStr(GetGlobalVariableValue("g_IncubationTimer"))
@@ -2230,6 +2230,7 @@ Public NotInheritable Class Maestro
 
         ' Stores this instance in MainModule._maestro before the deck population is built.
         MainModule._maestro = Me
+        DeckConfirmation.MainModule._maestro = Me
 
         'Get total number of major steps and major step names
         '----------------------------------------------------
@@ -2381,7 +2382,7 @@ Public NotInheritable Class Maestro
             _currentConsumable = Nothing
             _currentConsumableName = String.Empty
             _currentConsumableCategory = String.Empty
-            _visionFeatureResults = New Collection
+            _visionFeatureResults = New Microsoft.VisualBasic.Collection
 
             ' initial camera brightness
             _brightness = 5

@@ -95,6 +95,11 @@ Friend Module UiHelper
         Return CType(parent.Controls.Find(name, True)(0), T)
     End Function
 
+    ''' <summary>Presses the named button of a form.</summary>
+    Friend Sub Press(f As Form, buttonName As String)
+        FindControl(Of Button)(f, buttonName).PerformClick()
+    End Sub
+
     ''' <summary>The text of a message box (Mono's MessageBoxForm draws it itself).</summary>
     Friend Function MessageText(box As Form) As String
         Dim field = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)

@@ -1,0 +1,99 @@
+''' <summary>H9, H10, H12: deck layout macros of the real add-in against the host stand-in's named layouts and the consumables database.</summary>
+Public Class DeckMacroTests
+    Private Shared ReadOnly Added As New HashSet(Of String)
+
+    Public Sub New()
+        ConsumablesDatabase.Prepare()
+        For Each name As String In {"Deck Test Plate", "Deck Test Tips"}
+            If Added.Add(name) Then
+                Dim c As New MileVia.Shared.Consumables.clsConsumable With {.ConsumableName = name, .ConsumableDescription = "", .Category = If(name.EndsWith("Tips"), "Tip Box", "SBS Plate"),
+                    .Density = "96", .WellShape = "Circle", .BottomShape = "Flat", .Manufacturer = "Generic", .PartNumber = "", .Height = 20, .WellsDiameter = 6, .WellsDepth = 10}
+                Call New MileVia.Shared.Consumables.clsConsumablesAPI().AddConsumable(c)
+            End If
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub LayoutIsUpdatedRemovedSavedAndReset()
+        Dim run As New AddInHost
+        run.Maestro.SetParameterVariableValue("p_DeckLayout", "MainLayout")
+        run.Maestro.SetParameterVariableValue("p_NewConsumableName", "Deck Test Plate")
+        run.Maestro.SetParameterVariableValue("p_PlateName", "Samples")
+        run.Maestro.SetParameterVariableValue("p_DeckID", "B2")
+        run.Run("UpdateConsumableOnDeck")
+        Dim b2 = run.Maestro.DeckPosition("B2", "MainLayout")
+        Assert.Equal("Deck Test Plate", b2.Material.Consumable.ConsumableName)
+        Assert.Equal("Samples", b2.ValueDesignation)
+
+        run.Run("SaveDeckLayout")
+        run.Run("RemoveDeckMaterialFromLayout")
+        Assert.Equal("", run.Maestro.GetDeckVarIDAtLocation("B2", "MainLayout"))
+        run.Run("ResetDeckLayout")
+        Assert.Equal("Deck Test Plate", run.Maestro.GetDeckVarIDAtLocation("B2", "MainLayout"))
+        Assert.Equal("PlateNameB2", run.Maestro.DeckPosition("B2", "MainLayout").ValueDesignation)
+
+        run.Maestro.SetParameterVariableValue("p_NewConsumableName", "No Such Plate")
+        run.Run("UpdateConsumableOnDeck")
+        Assert.Equal("Deck Test Plate", run.Maestro.GetDeckVarIDAtLocation("B2", "MainLayout"))
+        Assert.Empty(run.Maestro.Errors)
+    End Sub
+
+    <Fact>
+    Public Sub StepDeckIsPopulatedAndConfirmedWithThePhoto()
+        Dim folder As String = "vbtests-decks-" & Guid.NewGuid().ToString("N")
+        Dim stepFolder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), folder, "1")
+        IO.Directory.CreateDirectory(stepFolder)
+        Using photo As New Drawing.Bitmap(40, 30)
+            photo.Save(IO.Path.Combine(stepFolder, "EntireDeckPhoto.png"), Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim run As New AddInHost
+        run.Maestro.SetGlobalVariableValue("g_NumberOfMajorSteps", 1)
+        run.Maestro.SetGlobalVariableValue("g_StepName1", "Setup")
+        run.Maestro.SetGlobalVariableValue("g_ApplicationName", "Library Prep")
+        run.Maestro.SetGlobalVariableValue("g_DeckLayoutFolder", folder)
+        run.Maestro.SetGlobalVariableValue("g_MajorStep", 1)
+        run.Run("InitializeDeckData")
+        run.Maestro.MacroParameterInputs = "A2,Deck Test Plate,PlateLocator,2,False"
+        run.Run("PopulateDeckLocation")
+        run.Maestro.MacroParameterInputs = "MainLayout"
+        run.Run("PopulateMaestroDeckForStep")
+        Dim a2 = run.Maestro.DeckPosition("A2", "MainLayout")
+        Assert.Equal(("Deck Test Plate", 2), (a2.Material.Consumable.ConsumableName, a2.NumberOfStackedConsumables))
+
+        Dim shown As New List(Of String)
+        RunOnUi(Sub()
+                    Using script As New DialogScript
+                        script.Answer("frmDeckLayout", Sub(f)
+                                                           shown.Add(f.GetType().Name)
+                                                           Press(f, "cmdOK")
+                                                       End Sub)
+                        script.Answer("frmDeckConfirmationPhoto", Sub(f)
+                                                                      shown.Add(If(FindControl(Of PictureBox)(f, "PictureBox1").Image Is Nothing, "no photo", "photo"))
+                                                                      Press(f, "cmdOK")
+                                                                  End Sub)
+                        run.Run("DisplayDeckConfirmationScreen")
+                        Assert.Equal(0, script.Pending)
+                    End Using
+                End Sub)
+        Assert.Equal({"frmDeckLayout", "photo"}, shown)
+        Assert.Null(run.Global_("g_ApplicationAborted"))
+        Assert.Empty(run.Maestro.Errors)
+    End Sub
+
+    <Fact>
+    Public Sub ReservedTipBoxComesFromTheLayoutAndTaughtPositions()
+        Dim run As New AddInHost
+        Dim tips As New MileVia.VSTA.MaestroMacroHost.clsConsumable With {.ConsumableName = "Deck Test Tips"}
+        For Each location As String In {"A0", "A1"}
+            run.Maestro.AddDeckMaterialToNamedLayout(location, tips, "Tips " & location, "MainLayout", "", 3)
+        Next
+        run.Maestro.SetGlobalVariableValue("g_MainLayout", "MainLayout")
+        run.Maestro.SetGlobalVariableValue("g_IsSunkenDeckNGS", False)
+        run.Maestro.SetGlobalVariableValue("g_NumberOfTipBoxPerDeck", 3)
+        run.Maestro.SetGlobalVariableValue("g_SpareTipBoxIndexHolderLocation", "A0")
+        run.Maestro.SetLocalVariableValue("l_NumberOfTipBoxPerDeck", 3)
+        run.Run("ResetTipBoxObject", "GetNextAvailableTipBoxLocation")
+        Assert.Equal((143, "A1", 3), (CInt(run.Global_("g_ReservedTipBoxYOffset")), CStr(run.Global_("g_SpareTipBoxIndexHolderLocation")), CInt(run.Local_("l_NumberOfTipBoxPerDeck"))))
+        Assert.Empty(run.Maestro.Errors)
+    End Sub
+End Class
