@@ -6,28 +6,10 @@
 # MILEVIA_ACCOUNTS_FILE (the sign-in stand-in's accounts file, see README).
 set -euo pipefail
 cd "$(dirname "$0")"
-port="${SQLSERVER_PORT:-1433}"
-data="${SQLSERVER_DATA:-$PWD/run/sqldata}"
 exe=003_MileViaSharedConsumables/src/bin/Debug/net48/MileViaSharedConsumables.exe
 [ -f "$exe" ] && [ -f stubs/SqlServer/bin/Debug/net48/SqlServer.exe ] || dotnet build MileVia.slnx -nologo -v q
 export MONO_IOMAP=all
 
-if ! (echo > "/dev/tcp/127.0.0.1/$port") 2>/dev/null; then
-  mkdir -p "$data"
-  mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe --port "$port" --data "$data" \
-    "Consumables=$PWD/003_MileViaSharedConsumables/src/Schema/Consumables.sql" > "$data/server.log" 2>&1 &
-  for _ in $(seq 100); do grep -q Listening "$data/server.log" 2>/dev/null && break; sleep 0.1; done
-fi
-
-csharp -r:002_MileViaSharedEncryption/src/bin/Debug/net48/MileViaSharedEncryption.dll -e "
-  var enc = new MileVia.Shared.Encryption.Encryption();
-  var hklm = Microsoft.Win32.Registry.LocalMachine;
-  hklm.CreateSubKey(@\"Software\DalroVia\Consumables\").SetValue(\"DSN\", \"Consumables\");
-  hklm.CreateSubKey(@\"Software\ODBC\ODBC.INI\ODBC Data Sources\").SetValue(\"Consumables\", \"SQL Server\");
-  var dsn = hklm.CreateSubKey(@\"Software\ODBC\ODBC.INI\Consumables\");
-  dsn.SetValue(\"Server\", \"127.0.0.1,$port\"); dsn.SetValue(\"Database\", \"Consumables\");
-  dsn.SetValue(\"Driver\", \"SQL Server\"); dsn.SetValue(\"Description\", \"Consumables database\");
-  var login = hklm.CreateSubKey(@\"Software\SECURE\DalroVia\Consumables\Database\");
-  login.SetValue(\"LoginName\", enc.Encrypt(\"consumables\")); login.SetValue(\"Password\", enc.Encrypt(\"consumables\"));"
+. ./consumables-db.sh
 
 if [ -n "${DISPLAY:-}" ]; then mono "$exe"; else xvfb-run -a mono "$exe"; fi

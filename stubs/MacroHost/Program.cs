@@ -93,9 +93,10 @@ namespace MileVia.VSTA.MaestroMacroHost
                 case "inputs": host.MacroParameterInputs = value; break;
                 case "application": host.CurrentApplicationName = value; break;
                 case "layout":
-                    string[] material = value.Split((char[])null, StringSplitOptions.RemoveEmptyEntries);
-                    var consumable = new clsConsumable { ConsumableName = material[0] };
-                    host.AddDeckMaterialToNamedLayout(left[2], ref consumable, material[0], left[1], "", material.Length > 1 ? int.Parse(material[1]) : 1);
+                    int stack = 1, space = value.LastIndexOf(' ');
+                    if (space > 0 && int.TryParse(value.Substring(space + 1), out stack)) value = value.Substring(0, space).Trim(); else stack = 1;
+                    var consumable = new clsConsumable { ConsumableName = value };
+                    host.AddDeckMaterialToNamedLayout(left[2], ref consumable, value, left[1], "", stack);
                     break;
                 default: throw new FormatException("Unknown input line: " + line);
             }
