@@ -7,7 +7,7 @@ cd "$(dirname "$0")"
 need=()
 command -v mono >/dev/null || need+=(mono-complete)
 command -v xvfb-run >/dev/null || need+=(xvfb)
-ldconfig -p | grep -q libgtk-3.so.0 || need+=(libgtk-3-0)
+ldconfig -p | grep libgtk-3.so.0 >/dev/null || need+=(libgtk-3-0)
 if [ ${#need[@]} -gt 0 ]; then
   apt-get update
   DEBIAN_FRONTEND=noninteractive apt-get install -y mono-complete xvfb libgtk-3-0
@@ -34,10 +34,15 @@ export MONO_REGISTRY_PATH="$sqldata/registry"
 schemas=()
 for f in */src/Schema/*.sql; do [ -f "$f" ] && schemas+=("$(basename "$f" .sql)=$PWD/$f"); done
 mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe --port 0 --data "$sqldata" "${schemas[@]}" > "$sqldata/server.log" 2>&1 &
-sqlpid=$!
-trap 'kill $sqlpid 2>/dev/null; rm -rf "$sqldata"' EXIT
+sqlpid=$! smspid=""
+trap 'kill $sqlpid $smspid 2>/dev/null; rm -rf "$sqldata"' EXIT
 for _ in $(seq 100); do grep -q Listening "$sqldata/server.log" && break; sleep 0.1; done
 export SQLSERVER_PORT="$(grep -o '[0-9]*$' "$sqldata/server.log" | head -1)"
+# the SMS gateway stand-in on a free port; the alert test points the add-in's setting at it
+smsport="$(python3 -c 'import socket; s = socket.socket(); s.bind(("127.0.0.1", 0)); print(s.getsockname()[1])')"
+export SMSGATEWAY_ADDRESS="http://127.0.0.1:$smsport/" SMSGATEWAY_LOG="$sqldata/sms.log"
+mono stubs/SmsGateway/bin/Debug/net48/SmsGateway.exe --port "$smsport" --log "$SMSGATEWAY_LOG" > "$sqldata/sms-server.log" 2>&1 &
+smspid=$!
 status=0 passed=0 failed=0
 for dir in tests/*/bin/Debug/net48; do
   dll="$dir/$(basename "$(dirname "$(dirname "$(dirname "$dir")")")").dll"

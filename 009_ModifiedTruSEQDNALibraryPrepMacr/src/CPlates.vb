@@ -166,7 +166,7 @@ Public Class CPlates
                         Next
 
                         'Put volume vector to reagent
-                        NewReagent.WellList = wellList
+                        NewReagent.WellList = New List(Of Double)(wellList)
                         ' This must run before the Clear below, while wellList still holds this
                         ' column's volumes.
                         NewReagent.InitializeReagentVolume()

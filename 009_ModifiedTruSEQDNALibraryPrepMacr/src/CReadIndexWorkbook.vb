@@ -109,7 +109,7 @@ Public Class CReadIndexWorkbook
                         If (Not rowList.Contains(nColStart)) Then
                             rowList.Add(nColStart)
                         End If
-                        If r = 1 Then
+                        If indexSet.SampleList Is Nothing Then
                             isOneToOne = (nCol = nColStart) And (nRow = nRowStart)
                         Else
                             isOneToOne = isOneToOne And (nCol = nColStart) And (nRow = nRowStart)

@@ -1402,7 +1402,7 @@ Public NotInheritable Class Maestro
 
         ' Fields are joined into one query string. Of these, only the message text was encoded by
         ' the caller.
-        Dim l_request_string = "https://http-2-1.simplesms-mobile.com/?&api_id=" _
+        Dim l_request_string = My.Settings.SMSGatewayAddress & "?&api_id=" _
                        + SMS_AccountID _
                        + "&api_user=" _
                        + SMS_AccountName _
@@ -1547,14 +1547,14 @@ Public NotInheritable Class Maestro
             End If
         End If
         If m_PlateList.Count <= 0 Then
-            SetLocalVariableValue("g_ApplicationAborted", "true")
+            SetGlobalVariableValue("g_ApplicationAborted", "true")
             RaiseErrorFromVSTA(-9999, errorMessageHeader, "No plat layout defined.")
             Exit Sub
         End If
         ' get deck ID from parameters
         myAspirateDeckID = GetParameterVariableValue("p_AspirateDeckID")
         If myAspirateDeckID.Equals(String.Empty) Then
-            SetLocalVariableValue("g_ApplicationAborted", "true")
+            SetGlobalVariableValue("g_ApplicationAborted", "true")
             RaiseErrorFromVSTA(-9999, errorMessageHeader, "Unable to determine reagent deck ID. Please check your input parameter - p_PlateName.")
             Exit Sub
         End If
@@ -1572,7 +1572,7 @@ Public NotInheritable Class Maestro
                 Try
                     myAspirteVolume = Convert.ToDecimal(GetParameterVariableValue("p_AspirateVolume"))
                 Catch ex As Exception
-                    SetLocalVariableValue("g_ApplicationAborted", "true")
+                    SetGlobalVariableValue("g_ApplicationAborted", "true")
                     RaiseErrorFromVSTA(-9999, errorMessageHeader, "Invalid input volumne. Please check your input parameter - p_AspirateVolume.")
                     Exit Sub
                 End Try
@@ -1586,7 +1586,7 @@ Public NotInheritable Class Maestro
                     SetLocalVariableValue("l_Col", myCol)
                     SetLocalVariableValue("l_AspirateColStart", myAspirateColStart)
                 Else
-                    SetLocalVariableValue("g_ApplicationAborted", "true")
+                    SetGlobalVariableValue("g_ApplicationAborted", "true")
                     RaiseErrorFromVSTA(-9999, errorMessageHeader, myErrorMessage)
                 End If
             End If

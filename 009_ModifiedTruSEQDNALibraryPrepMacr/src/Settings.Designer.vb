@@ -316,6 +316,15 @@ Partial Friend NotInheritable Class Settings
             Me("SQLDBConn") = value
         End Set
     End Property
+    
+    <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+     Global.System.Configuration.DefaultSettingValueAttribute("https://http-2-1.simplesms-mobile.com/")>  _
+    Public ReadOnly Property SMSGatewayAddress() As String
+        Get
+            Return CType(Me("SMSGatewayAddress"),String)
+        End Get
+    End Property
 End Class
 
 Namespace My

@@ -60,6 +60,8 @@ namespace MileVia.VSTA.MaestroMacroHost
         /// <summary>Creates the add-in's [EntryPoint] class through the contracts and starts it.</summary>
         public static IEntryPointContract Load(Application host, Assembly addIn)
         {
+            // the automation servers of the host's machine that macros create by ProgID: the Excel stand-in
+            AppDomain.CurrentDomain.Load(typeof(ExcelStandIn.Application).Assembly.GetName());
             Type entry = addIn.GetTypes().First(t => t.GetCustomAttributes(typeof(EntryPointAttribute), false).Length > 0);
             var services = new HostServices(host);
             var instance = (IEntryPointContract)Activator.CreateInstance(entry, BindingFlags.Instance | BindingFlags.Public | BindingFlags.NonPublic,

@@ -51,6 +51,9 @@ Friend Module UiHelper
         Private ReadOnly steps As New Queue(Of KeyValuePair(Of String, Action(Of Form)))
         Private ReadOnly t As New System.Windows.Forms.Timer With {.Interval = 150}
         Private ReadOnly started As Date = Now
+        ' disposed at the end, last first, while their owners are alive: Mono's finalizer of a dialog left
+        ' undisposed detaches it from an owner whose fonts may already be gone, and the test process dies
+        Private ReadOnly answered As New Stack(Of Form)
 
         Public Sub New()
             AddHandler t.Tick, Sub()
@@ -67,6 +70,7 @@ Friend Module UiHelper
                                            ' acted on outside the tick, so that a dialog it opens is answered by the next tick
                                            Dim act As Action(Of Form) = steps.Dequeue().Value
                                            Dim target As Form = f
+                                           answered.Push(target)
                                            f.BeginInvoke(Sub() act(target))
                                            Exit For
                                        End If
@@ -88,6 +92,9 @@ Friend Module UiHelper
 
         Public Sub Dispose() Implements IDisposable.Dispose
             t.Dispose()
+            For Each f As Form In answered
+                f.Dispose()
+            Next
         End Sub
     End Class
 
