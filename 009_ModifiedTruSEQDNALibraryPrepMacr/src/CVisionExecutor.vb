@@ -538,13 +538,13 @@ Public Class CVisionExecutor
 
             ExpectedHeight = _maestro.GetStackedConsumablesAtLocation("D0")
 
-            If _heightOfSunkenDeck(2) <> ExpectedHeight Then
+            If _heightOfSunkenDeck(1) <> ExpectedHeight Then
                 _rr.errors(1) = True
             End If
 
             ExpectedHeight = _maestro.GetStackedConsumablesAtLocation("C1")
 
-            If _heightOfSunkenDeck(3) <> ExpectedHeight Then
+            If _heightOfSunkenDeck(2) <> ExpectedHeight Then
                 _rr.errors(2) = True
             End If
 

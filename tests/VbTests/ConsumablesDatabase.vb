@@ -25,6 +25,13 @@ Friend Module ConsumablesDatabase
             End Using
         Next
         PrepareAccounts()
+        ' the macro tests' consumables, all added before the add-in's first read of the master list, which it keeps
+        For Each c In {("Deck Test Plate", "SBS Plate", "96"), ("Deck Test Tips", "Tip Box", "96"), ("Vision Test Tips", "Tip Box", "96"),
+                       ("Vision Test Plate", "SBS Plate", "96"), ("Vision Test 384", "SBS Plate", "384")}
+            Call New MileVia.Shared.Consumables.clsConsumablesAPI().AddConsumable(New MileVia.Shared.Consumables.clsConsumable With {
+                .ConsumableName = c.Item1, .ConsumableDescription = "", .Category = c.Item2, .Density = c.Item3, .WellShape = "Circle",
+                .BottomShape = "Flat", .Manufacturer = "Generic", .PartNumber = "", .Height = 20, .WellsDiameter = 6, .WellsDepth = 10})
+        Next
         prepared = True
     End Sub
 

@@ -1,16 +1,7 @@
 ''' <summary>H9, H10, H12: deck layout macros of the real add-in against the host stand-in's named layouts and the consumables database.</summary>
 Public Class DeckMacroTests
-    Private Shared ReadOnly Added As New HashSet(Of String)
-
     Public Sub New()
         ConsumablesDatabase.Prepare()
-        For Each name As String In {"Deck Test Plate", "Deck Test Tips"}
-            If Added.Add(name) Then
-                Dim c As New MileVia.Shared.Consumables.clsConsumable With {.ConsumableName = name, .ConsumableDescription = "", .Category = If(name.EndsWith("Tips"), "Tip Box", "SBS Plate"),
-                    .Density = "96", .WellShape = "Circle", .BottomShape = "Flat", .Manufacturer = "Generic", .PartNumber = "", .Height = 20, .WellsDiameter = 6, .WellsDepth = 10}
-                Call New MileVia.Shared.Consumables.clsConsumablesAPI().AddConsumable(c)
-            End If
-        Next
     End Sub
 
     <Fact>

@@ -1,0 +1,148 @@
+Imports System.Drawing
+Imports Emgu.CV
+Imports Emgu.CV.Structure
+
+''' <summary>H11: the Vision* macros of the real add-in in the host stand-in, on camera frames written for the camera stand-in.</summary>
+<Trait("Category", "Vision")>
+Public Class VisionMacroTests
+    Private Shared ReadOnly Deck As New Bgr(190, 190, 190)
+    Private Shared ReadOnly Hole As New Bgr(50, 50, 50)
+
+    Public Sub New()
+        ConsumablesDatabase.Prepare()
+    End Sub
+
+    Private Shared Function Plain(colour As Bgr) As Image(Of Bgr, Byte)
+        Dim frame As New Image(Of Bgr, Byte)(640, 480)
+        frame.Draw(New Rectangle(0, 0, 640, 480), colour, -1)
+        Return frame
+    End Function
+
+    Private Shared Sub Circles(frame As Image(Of Bgr, Byte), first As Point, rows As Integer, cols As Integer, pitch As Integer, diameter As Integer, colour As Bgr)
+        For r As Integer = 0 To rows - 1
+            For c As Integer = 0 To cols - 1
+                frame.Draw(New CircleF(New PointF(first.X + c * pitch, first.Y + r * pitch), diameter / 2.0F), colour, -1)
+            Next
+        Next
+    End Sub
+
+    ''' <summary>The camera stand-in's folder, holding this one frame.</summary>
+    Private Shared Sub UseFrame(frame As Image(Of Bgr, Byte))
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "vbframes-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        frame.ToBitmap().Save(IO.Path.Combine(folder, "00.png"), Imaging.ImageFormat.Png)
+        Environment.SetEnvironmentVariable(Capture.FolderSetting, folder)
+    End Sub
+
+    ''' <summary>VisionInit, then the host's current layout (Main) with the test tips stacked as given, read by VisionSetCurrentLayoutName.</summary>
+    Private Shared Function VisionRun(ParamArray stacks() As (Location As String, Count As Integer)) As AddInHost
+        Return VisionRun(stacks.Select(Function(s) (s.Location, "Vision Test Tips", s.Count)).ToArray())
+    End Function
+
+    Private Shared Function VisionRun(deck() As (Location As String, Consumable As String, Count As Integer)) As AddInHost
+        Dim run As New AddInHost
+        For Each s In deck
+            Dim consumable As New MileVia.VSTA.MaestroMacroHost.clsConsumable With {.ConsumableName = s.Consumable}
+            run.Maestro.AddDeckMaterialToNamedLayout(s.Location, consumable, s.Consumable & " " & s.Location, "Main", "", s.Count)
+        Next
+        run.Maestro.MacroParameterInputs = "Main"
+        run.Run("VisionInit", "VisionSetCurrentLayoutName")
+        Return run
+    End Function
+
+    <Fact>
+    Public Sub SunkenDeckAtC1ChecksEachLocationAgainstItsOwnStackAndIsLogged()
+        Dim port As String = Environment.GetEnvironmentVariable("SQLSERVER_PORT")
+        Dim connection As String = "Data Source=127.0.0.1," & port & ";Initial Catalog=NGS;User Id=tests;Password=tests"
+        ' quadrants: upper left flat (0), lower left large holes (3), upper right many small holes (2), lower right few small holes (3)
+        Dim frame As Image(Of Bgr, Byte) = Plain(Deck)
+        Circles(frame, New Point(40, 290), 2, 3, 60, 28, Hole)
+        Circles(frame, New Point(350, 20), 5, 6, 45, 20, Hole)
+        Circles(frame, New Point(360, 290), 2, 3, 60, 20, Hole)
+        UseFrame(frame)
+        Dim run As AddInHost = VisionRun(("D0", 3), ("C1", 2), ("D1", 3))
+        ' 001's own setting, where CVisionConnectDB takes its connection
+        Dim settings As Type = Type.GetType("DeckConfirmation.Properties.Settings, DeckConfirmation", True)
+        CType(settings.GetProperty("Default").GetValue(Nothing), System.Configuration.ApplicationSettingsBase)("SQLDBConn") = connection
+        run.Maestro.SetGlobalVariableValue("g_VisionDeckLocation", "C1")
+        run.Maestro.SetGlobalVariableValue("g_VisionLogToDatabase", True)
+        run.Run("VisionSetCurrentDeckLocationAndConsumable", "VisionSunkenDeckC1", "VisionStoreSunkenDeck", "VisionRelease")
+        Assert.Equal(("Vision Test Tips", True), (CStr(run.Global_("g_VisionConsumableName")), CBool(run.Global_("g_VisionOKToProceed_SingleLocation"))))
+        Assert.Empty(run.Maestro.Errors)
+        Using cn As New Data.SqlClient.SqlConnection(connection)
+            cn.Open()
+            Dim cmd As New Data.SqlClient.SqlCommand("SELECT ExpectedValue, Error FROM VisionData WHERE Feature = 'SD' AND DeckLocation = @loc", cn)
+            cmd.Parameters.AddWithValue("@loc", "C1")
+            Using r = cmd.ExecuteReader()
+                Assert.True(r.Read())
+                Assert.Equal(("0|3|2|3", False), (r.GetString(0), Convert.ToBoolean(r(1))))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MissingTipIsDiagnosedAndTheOperatorStopsTheRun()
+        Dim frame As Image(Of Bgr, Byte) = Plain(New Bgr(60, 60, 60))
+        frame.Draw(New Rectangle(0, 420, 640, 60), New Bgr(255, 255, 255), -1)
+        Circles(frame, New Point(150, 80), 8, 12, 36, 32, New Bgr(220, 150, 100))
+        Circles(frame, New Point(294, 188), 1, 1, 36, 32, New Bgr(30, 30, 220))
+        UseFrame(frame)
+        Dim run As AddInHost = VisionRun(("D1", 1))
+        run.Maestro.SetGlobalVariableValue("g_VisionDeckLocation", "D1")
+        run.Maestro.SetGlobalVariableValue("g_VisionLogToDatabase", False)
+        Dim shown As New List(Of String)
+        RunOnUi(Sub()
+                    Using script As New DialogScript
+                        script.Answer("TipsForm", Sub(f)
+                                                      shown.Add(f.Text)
+                                                      f.Close()
+                                                  End Sub)
+                        script.Answer("OKToProceedForm", Sub(f) Press(f, "btnNo"))
+                        run.Run("VisionSetCurrentDeckLocationAndConsumable", "VisionTips", "VisionStoreTips", "VisionCheckIfOkToProceed", "VisionRelease")
+                        Assert.Equal(0, script.Pending)
+                    End Using
+                End Sub)
+        Assert.Equal({"Tip Detection, Deck Location: D1"}, shown)
+        Assert.Equal("True", run.Global_("g_ApplicationAborted"))
+        Assert.Empty(run.Maestro.Errors)
+    End Sub
+
+    <Fact>
+    Public Sub RecognitionFlagsTheWrongLocationOfItsGroupOnly()
+        ' the camera sees the group turned a half turn: image upper left a 96 plate (B3), lower left a 384 plate (A3),
+        ' upper right empty deck (B2), lower right a tip box (A2)
+        Dim plate As New Bgr(200, 130, 110), well As New Bgr(90, 60, 50)
+        Dim frame As Image(Of Bgr, Byte) = Plain(New Bgr(80, 80, 80))
+        frame.Draw(New Rectangle(0, 0, 330, 250), plate, -1)
+        Circles(frame, New Point(30, 30), 6, 9, 32, 19, well)
+        frame.Draw(New Rectangle(0, 230, 330, 250), plate, -1)
+        Circles(frame, New Point(25, 265), 10, 14, 20, 13, well)
+        frame.Draw(New Rectangle(310, 230, 330, 250), plate, -1)
+        Circles(frame, New Point(350, 270), 6, 8, 36, 30, well)
+        UseFrame(frame)
+        ' B2 should hold a 384 plate
+        Dim deck = {("A2", "Vision Test Tips", 1), ("B2", "Vision Test 384", 1), ("A3", "Vision Test 384", 1), ("B3", "Vision Test Plate", 1)}
+        Dim run As AddInHost = VisionRun(deck)
+        run.Maestro.SetGlobalVariableValue("g_NumberOfMajorSteps", 1)
+        run.Maestro.SetGlobalVariableValue("g_StepName1", "Setup")
+        run.Maestro.SetGlobalVariableValue("g_ApplicationName", "Vision")
+        run.Maestro.SetGlobalVariableValue("g_DeckLayoutFolder", "vbtests-vision-" & Guid.NewGuid().ToString("N"))
+        run.Maestro.SetGlobalVariableValue("g_MajorStep", 1)
+        run.Maestro.SetGlobalVariableValue("g_VisionLogToDatabase", False)
+        run.Run("InitializeDeckData")
+        For Each d In deck
+            run.Maestro.MacroParameterInputs = d.Item1 & "," & d.Item2 & ",PlateLocator,1,False"
+            run.Run("PopulateDeckLocation")
+        Next
+        run.Run("VisionRecA2", "VisionStoreRec")
+        Dim proceed As New List(Of Boolean)
+        For Each location As String In {"A2", "B2", "A3", "B3"}
+            run.Maestro.SetGlobalVariableValue("g_VisionDeckLocation", location)
+            run.Run("VisionOKToProceed_CheckSingleLocation")
+            proceed.Add(CBool(run.Global_("g_VisionOKToProceed_SingleLocation")))
+        Next
+        Assert.Equal({True, False, True, True}, proceed)
+        Assert.Equal(False, run.Global_("g_VisionSingleLocation_HasRiser"))
+        Assert.Empty(run.Maestro.Errors)
+    End Sub
+End Class
