@@ -32,6 +32,13 @@ Friend Module ConsumablesDatabase
                 .ConsumableName = c.Item1, .ConsumableDescription = "", .Category = c.Item2, .Density = c.Item3, .WellShape = "Circle",
                 .BottomShape = "Flat", .Manufacturer = "Generic", .PartNumber = "", .Height = 20, .WellsDiameter = 6, .WellsDepth = 10})
         Next
+        ' the editor has no notch fields: the vision test plate gets its notch (lower right) in the table
+        Using cn As New Data.SqlClient.SqlConnection("Data Source=127.0.0.1," & port & ";Initial Catalog=Consumables;User Id=tests;Password=tests")
+            cn.Open()
+            Dim cmd As New Data.SqlClient.SqlCommand("UPDATE dbo.Consumables SET bNotchLR = 1 WHERE vchName = @name", cn)
+            cmd.Parameters.AddWithValue("@name", "Vision Test Plate")
+            cmd.ExecuteNonQuery()
+        End Using
         prepared = True
     End Sub
 

@@ -145,4 +145,83 @@ Public Class VisionMacroTests
         Assert.Equal(False, run.Global_("g_VisionSingleLocation_HasRiser"))
         Assert.Empty(run.Maestro.Errors)
     End Sub
+
+    <Fact>
+    Public Sub HeightMismatchIsShownAndTheOperatorGoesOnAndLightingIsAveraged()
+        ' the edge of a 384 stack 428 px from the plate's reference edge: two plates, where the layout says three
+        Dim frame As Image(Of Bgr, Byte) = Plain(Deck)
+        frame.Draw(New Rectangle(105, 90, 428, 250), Hole, -1)
+        UseFrame(frame)
+        Dim run As AddInHost = VisionRun(("C4", 3))
+        run.Maestro.SetGlobalVariableValue("g_VisionDeckLocation", "C4")
+        run.Maestro.SetGlobalVariableValue("g_VisionLogToDatabase", False)
+        Dim shown As New List(Of String)
+        RunOnUi(Sub()
+                    Using script As New DialogScript
+                        script.Answer("HeightForm", Sub(f)
+                                                        shown.Add(f.Text)
+                                                        f.Close()
+                                                    End Sub)
+                        script.Answer("OKToProceedForm", Sub(f) Press(f, "btnYes"))
+                        run.Run("VisionSetCurrentDeckLocationAndConsumable", "VisionHeight", "VisionStoreHeight", "VisionCheckIfOkToProceed")
+                        Assert.Equal(0, script.Pending)
+                    End Using
+                End Sub)
+        Assert.Equal({"Height, Deck Location: C4"}, shown)
+        Assert.Equal("False", run.Global_("g_ApplicationAborted"))
+
+        ' a first reading is taken as it is, a later one is averaged with the stored one
+        UseFrame(Plain(New Bgr(60, 120, 180)))
+        run.Maestro.MacroParameterInputs = "C4"
+        run.Maestro.SetGlobalVariableValue("g_VisionLighting_C4", "0,0,0")
+        run.Run("VisionDoLightingEval")
+        Assert.Equal("60,120,180", run.Global_("g_VisionLighting_C4"))
+        Assert.Contains("UL:60,120,180", CStr(run.Global_("g_VisionLighting_C4Quads")).Replace(" ", ""))
+        run.Maestro.SetGlobalVariableValue("g_VisionLighting_C4", "80,140,200")
+        run.Run("VisionDoLightingEval", "VisionRelease")
+        Assert.Equal("70,130,190", run.Global_("g_VisionLighting_C4"))
+        Assert.Empty(run.Maestro.Errors)
+    End Sub
+
+    ''' <summary>A 96 plate seen from the camera, its corner in the image's upper left (the deck's lower right) cut or not.</summary>
+    Private Shared Function Plate96(cutCorner As Boolean) As Image(Of Bgr, Byte)
+        Dim bitmap As New Bitmap(640, 480)
+        Using g As Graphics = Graphics.FromImage(bitmap)
+            g.Clear(Color.FromArgb(110, 110, 110))
+            Dim outline() As Point = If(cutCorner, {New Point(105, 114), New Point(144, 75), New Point(580, 75), New Point(580, 370), New Point(105, 370)},
+                                        {New Point(105, 75), New Point(580, 75), New Point(580, 370), New Point(105, 370)})
+            g.FillPolygon(New SolidBrush(Color.FromArgb(220, 220, 220)), outline)
+            For r As Integer = 0 To 7
+                For c As Integer = 0 To 11
+                    g.FillRectangle(New SolidBrush(Color.FromArgb(40, 40, 40)), 150 + c * 32, 110 + r * 32, 21, 21)
+                Next
+            Next
+        End Using
+        Return New Image(Of Bgr, Byte)(bitmap)
+    End Function
+
+    <Fact>
+    Public Sub WrongNotchIsShownAndTheOperatorStopsTheRun()
+        Dim run As AddInHost = VisionRun({("A2", "Vision Test Plate", 1)})
+        run.Maestro.SetGlobalVariableValue("g_VisionDeckLocation", "A2")
+        run.Maestro.SetGlobalVariableValue("g_VisionLogToDatabase", False)
+        UseFrame(Plate96(True))
+        run.Run("VisionSetCurrentDeckLocationAndConsumable", "VisionNotchOn96", "VisionStoreNotch")
+        UseFrame(Plate96(False))
+        Dim shown As New List(Of String)
+        RunOnUi(Sub()
+                    Using script As New DialogScript
+                        script.Answer("Notch96Form", Sub(f)
+                                                         shown.Add(f.Text)
+                                                         f.Close()
+                                                     End Sub)
+                        script.Answer("OKToProceedForm", Sub(f) Press(f, "btnNo"))
+                        run.Run("VisionNotchOn96", "VisionStoreNotch", "VisionCheckIfOkToProceed", "VisionRelease")
+                        Assert.Equal(0, script.Pending)
+                    End Using
+                End Sub)
+        Assert.Single(shown)
+        Assert.Equal("True", run.Global_("g_ApplicationAborted"))
+        Assert.Empty(run.Maestro.Errors)
+    End Sub
 End Class
