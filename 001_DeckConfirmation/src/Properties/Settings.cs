@@ -2,7 +2,8 @@ namespace DeckConfirmation.Properties
 {
     /// <summary>
     /// The part's settings, as 009 keeps its own: SQLDBConn is the connection string of the
-    /// database that holds table VisionData (userSettings of the program's .config file).
+    /// database that holds table VisionData (applicationSettings of the program's .config file; Mono
+    /// reads no userSettings from it).
     /// </summary>
     internal sealed class Settings : global::System.Configuration.ApplicationSettingsBase
     {
@@ -13,7 +14,7 @@ namespace DeckConfirmation.Properties
             get { return defaultInstance; }
         }
 
-        [global::System.Configuration.UserScopedSettingAttribute()]
+        [global::System.Configuration.ApplicationScopedSettingAttribute()]
         [global::System.Configuration.DefaultSettingValueAttribute("")]
         public string SQLDBConn
         {
