@@ -87,11 +87,13 @@ Public Class WorkbookMacroTests
         Assert.Equal("true", run.Global_("g_ApplicationAborted"))
         Assert.Null(run.Local_("g_ApplicationAborted"))
 
-        ' ValidateWorkBook reads the layout again, then the index sheet, which this workbook lacks
+        ' ValidateWorkBook reads the layout again, shown as the simple sample information this time and
+        ' cancelled, then the index sheet, which this workbook lacks
         run.Maestro.SetGlobalVariableValue("g_IndexWorkSheet", "Index")
+        run.Maestro.SetGlobalVariableValue("g_IsShowSimplePlateInfo", True)
         RunOnUi(Sub()
                     Using script As New DialogScript
-                        script.Answer("frmPlates", Sub(f) Press(f, "btnOK"))
+                        script.Answer("frmSampleInformation", Sub(f) Press(f, "btnCancel"))
                         run.Run("ValidateWorkBook")
                         Assert.Equal(0, script.Pending)
                     End Using
@@ -101,22 +103,26 @@ Public Class WorkbookMacroTests
 
     <Fact>
     Public Sub IndexWorkbookGivesSamplesIndexesAndWells()
-        ' sample (its destination well), index: index 2 sits in well B1 of the index plate, index 4 in D1;
+        ' sample (its destination well), index: index 2 sits in well B1 of the index plate, index 28 in D4;
         ' only the last sample lands in its index's own well, so the mapping is not one-to-one
         Dim book As String = Workbooks.Write(New Dictionary(Of String, Dictionary(Of (Integer, Integer), Object)) From {{"Index", Sheet(
             4, 1, "A2", 4, 2, 2, 4, 3, "IDX2",
             5, 1, "C3", 5, 2, 2, 5, 3, "IDX2",
-            6, 1, "D1", 6, 2, 4, 6, 3, "IDX4")}})
+            6, 1, "D4", 6, 2, 28, 6, 3, "IDX28")}})
         Dim run As New AddInHost
         run.Maestro.SetGlobalVariableValue("g_ExcelWorkBook", book)
         run.Maestro.SetGlobalVariableValue("g_IndexWorkSheet", "Index")
         run.Maestro.SetLocalVariableValue("l_BarcodeIndexCounter", 2)
         run.Maestro.SetLocalVariableValue("l_SubIndex", 1)
         run.Run("ReadDNABarcodeIndex", "GetNumberOfDNABarcodeSamples", "GetMaxBarcodeIndex", "GetNextBarcodeIndexID", "IsOneToOneMapping", "GetSampleInfoForIndexLoopCounter")
-        Assert.Equal((3, 4, 2), (CInt(run.Global_("g_NumberOfSamples")), CInt(run.Local_("l_MaxBarcodeIndex")), CInt(run.Local_("l_NumIndex"))))
+        Assert.Equal((3, 28, 2), (CInt(run.Global_("g_NumberOfSamples")), CInt(run.Local_("l_MaxBarcodeIndex")), CInt(run.Local_("l_NumIndex"))))
         Assert.Equal(False, run.Local_("l_IsOneToOneMapping"))
         Assert.Equal(("C3", 2, 1, 5, 5), (CStr(run.Local_("l_SampleID")), CInt(run.Local_("l_AspirateRow")), CInt(run.Local_("l_AspirateCol")),
                                           CInt(run.Local_("l_DispenseRow")), CInt(run.Local_("l_DispenseCol"))))
+        ' the first destination column (A2 → 2) and the first index-plate column (B1 → 1); a 384 column n → 2n − 1
+        run.Maestro.SetLocalVariableValue("l_Column", 5)
+        run.Run("SetAspirateDispenseColumn", "GetRowColOffsetFor384WellPlate")
+        Assert.Equal((2, 1, 9), (CInt(run.Local_("l_DispenseCol")), CInt(run.Local_("l_AspirateCol")), CInt(run.Local_("l_Column"))))
         Assert.Empty(run.Maestro.Errors)
     End Sub
 
