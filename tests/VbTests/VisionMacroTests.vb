@@ -50,6 +50,23 @@ Public Class VisionMacroTests
         Return run
     End Function
 
+    ''' <summary>Runs the macros with the operator closing each <paramref name="diagnose"/> window (its captions are returned) and answering the OK-to-proceed question.</summary>
+    Private Shared Function RunAnswering(run As AddInHost, diagnose As String, proceedButton As String, ParamArray macros() As String) As List(Of String)
+        Dim shown As New List(Of String)
+        RunOnUi(Sub()
+                    Using script As New DialogScript
+                        script.Answer(diagnose, Sub(f)
+                                                    shown.Add(f.Text)
+                                                    f.Close()
+                                                End Sub)
+                        script.Answer("OKToProceedForm", Sub(f) Press(f, proceedButton))
+                        run.Run(macros)
+                        Assert.Equal(0, script.Pending)
+                    End Using
+                End Sub)
+        Return shown
+    End Function
+
     <Fact>
     Public Sub SunkenDeckAtC1ChecksEachLocationAgainstItsOwnStackAndIsLogged()
         Dim port As String = Environment.GetEnvironmentVariable("SQLSERVER_PORT")
@@ -90,19 +107,8 @@ Public Class VisionMacroTests
         Dim run As AddInHost = VisionRun(("D1", 1))
         run.Maestro.SetGlobalVariableValue("g_VisionDeckLocation", "D1")
         run.Maestro.SetGlobalVariableValue("g_VisionLogToDatabase", False)
-        Dim shown As New List(Of String)
-        RunOnUi(Sub()
-                    Using script As New DialogScript
-                        script.Answer("TipsForm", Sub(f)
-                                                      shown.Add(f.Text)
-                                                      f.Close()
-                                                  End Sub)
-                        script.Answer("OKToProceedForm", Sub(f) Press(f, "btnNo"))
-                        run.Run("VisionSetCurrentDeckLocationAndConsumable", "VisionTips", "VisionStoreTips", "VisionCheckIfOkToProceed", "VisionRelease")
-                        Assert.Equal(0, script.Pending)
-                    End Using
-                End Sub)
-        Assert.Equal({"Tip Detection, Deck Location: D1"}, shown)
+        Assert.Equal({"Tip Detection, Deck Location: D1"},
+                     RunAnswering(run, "TipsForm", "btnNo", "VisionSetCurrentDeckLocationAndConsumable", "VisionTips", "VisionStoreTips", "VisionCheckIfOkToProceed", "VisionRelease"))
         Assert.Equal("True", run.Global_("g_ApplicationAborted"))
         Assert.Empty(run.Maestro.Errors)
     End Sub
@@ -155,19 +161,8 @@ Public Class VisionMacroTests
         Dim run As AddInHost = VisionRun(("C4", 3))
         run.Maestro.SetGlobalVariableValue("g_VisionDeckLocation", "C4")
         run.Maestro.SetGlobalVariableValue("g_VisionLogToDatabase", False)
-        Dim shown As New List(Of String)
-        RunOnUi(Sub()
-                    Using script As New DialogScript
-                        script.Answer("HeightForm", Sub(f)
-                                                        shown.Add(f.Text)
-                                                        f.Close()
-                                                    End Sub)
-                        script.Answer("OKToProceedForm", Sub(f) Press(f, "btnYes"))
-                        run.Run("VisionSetCurrentDeckLocationAndConsumable", "VisionHeight", "VisionStoreHeight", "VisionCheckIfOkToProceed")
-                        Assert.Equal(0, script.Pending)
-                    End Using
-                End Sub)
-        Assert.Equal({"Height, Deck Location: C4"}, shown)
+        Assert.Equal({"Height, Deck Location: C4"},
+                     RunAnswering(run, "HeightForm", "btnYes", "VisionSetCurrentDeckLocationAndConsumable", "VisionHeight", "VisionStoreHeight", "VisionCheckIfOkToProceed"))
         Assert.Equal("False", run.Global_("g_ApplicationAborted"))
 
         ' a first reading is taken as it is, a later one is averaged with the stored one
@@ -208,19 +203,7 @@ Public Class VisionMacroTests
         UseFrame(Plate96(True))
         run.Run("VisionSetCurrentDeckLocationAndConsumable", "VisionNotchOn96", "VisionStoreNotch")
         UseFrame(Plate96(False))
-        Dim shown As New List(Of String)
-        RunOnUi(Sub()
-                    Using script As New DialogScript
-                        script.Answer("Notch96Form", Sub(f)
-                                                         shown.Add(f.Text)
-                                                         f.Close()
-                                                     End Sub)
-                        script.Answer("OKToProceedForm", Sub(f) Press(f, "btnNo"))
-                        run.Run("VisionNotchOn96", "VisionStoreNotch", "VisionCheckIfOkToProceed", "VisionRelease")
-                        Assert.Equal(0, script.Pending)
-                    End Using
-                End Sub)
-        Assert.Single(shown)
+        Assert.Single(RunAnswering(run, "Notch96Form", "btnNo", "VisionNotchOn96", "VisionStoreNotch", "VisionCheckIfOkToProceed", "VisionRelease"))
         Assert.Equal("True", run.Global_("g_ApplicationAborted"))
         Assert.Empty(run.Maestro.Errors)
     End Sub
