@@ -61,17 +61,12 @@ namespace DeckConfirmation
             _image3 = image3;
         }
 
-
-        /// <summary>
-        /// Getters and Setters
-        /// </summary>
         /// <summary>
         /// A result with one image; the other three image slots stay null.
         /// </summary>
         public CVisionFeature(string feature, string deckLocation, string expectedOrActualValues, RecResult rr,
             bool errorFlag, Object diagnose, Object image0)
         {
-            Object none = null;
             _feature = feature;
             _deckLocation = deckLocation;
             _expectedOrActualValues = expectedOrActualValues;
@@ -79,11 +74,12 @@ namespace DeckConfirmation
             _errorFlag = errorFlag;
             _diagnose = diagnose;
             _image0 = image0;
-            _image1 = none;
-            _image2 = none;
-            _image3 = none;
         }
 
+
+        /// <summary>
+        /// Getters and Setters
+        /// </summary>
         public object Image0
         {
             get{return _image0;}
