@@ -33,7 +33,7 @@ Friend Module ConsumablesDatabase
                 .BottomShape = "Flat", .Manufacturer = "Generic", .PartNumber = "", .Height = 20, .WellsDiameter = 6, .WellsDepth = 10})
         Next
         ' the editor has no notch fields: the vision test plate gets its notch (lower right) in the table
-        Using cn As New Data.SqlClient.SqlConnection("Data Source=127.0.0.1," & port & ";Initial Catalog=Consumables;User Id=tests;Password=tests")
+        Using cn As New Data.SqlClient.SqlConnection(ConnectionString("Consumables"))
             cn.Open()
             Dim cmd As New Data.SqlClient.SqlCommand("UPDATE dbo.Consumables SET bNotchLR = 1 WHERE vchName = @name", cn)
             cmd.Parameters.AddWithValue("@name", "Vision Test Plate")
@@ -41,6 +41,11 @@ Friend Module ConsumablesDatabase
         End Using
         prepared = True
     End Sub
+
+    ''' <summary>The SQL stand-in's connection string for a catalog.</summary>
+    Friend Function ConnectionString(catalog As String) As String
+        Return "Data Source=127.0.0.1," & Environment.GetEnvironmentVariable("SQLSERVER_PORT") & ";Initial Catalog=" & catalog & ";User Id=tests;Password=tests"
+    End Function
 
     ''' <summary>alice is in "Consumables Administrators", bob is not.</summary>
     Friend Sub PrepareAccounts()

@@ -69,8 +69,7 @@ Public Class VisionMacroTests
 
     <Fact>
     Public Sub SunkenDeckAtC1ChecksEachLocationAgainstItsOwnStackAndIsLogged()
-        Dim port As String = Environment.GetEnvironmentVariable("SQLSERVER_PORT")
-        Dim connection As String = "Data Source=127.0.0.1," & port & ";Initial Catalog=NGS;User Id=tests;Password=tests"
+        Dim connection As String = ConsumablesDatabase.ConnectionString("NGS")
         ' quadrants: upper left flat (0), lower left large holes (3), upper right many small holes (2), lower right few small holes (3)
         Dim frame As Image(Of Bgr, Byte) = Plain(Deck)
         Circles(frame, New Point(40, 290), 2, 3, 60, 28, Hole)
