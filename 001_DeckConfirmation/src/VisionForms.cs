@@ -124,10 +124,10 @@ namespace DeckConfirmation
 
         public void ShowNotchVF(CVisionFeature vfd)
         {
-            ShowPicture(0, vfd.Image0, "Upper");
-            ShowPicture(1, vfd.Image1, "Left");
-            ShowPicture(2, vfd.Image2, "Right");
-            ShowPicture(3, vfd.Image3, "Whole plate");
+            ShowPicture(0, vfd.Image0, "Lower right");
+            ShowPicture(1, vfd.Image1, "Upper right");
+            ShowPicture(2, vfd.Image2, "Lower left");
+            ShowPicture(3, vfd.Image3, "Upper left");
             Label1.Text = vfd.ExpectedOrActualValues;
         }
     }
@@ -156,7 +156,7 @@ namespace DeckConfirmation
             string[] expected = { rr.lrExpected, rr.urExpected, rr.llExpected, rr.ulExpected };
             string[] actual = { rr.lrActual, rr.urActual, rr.llActual, rr.ulActual };
             for (int i = 0; i < 4; i++)
-                ShowPicture(i, recDiagnose.userImage[i], (rr.errors[i] ? "ERROR  " : "") + "expected: " + expected[i] + ", found: " + actual[i]);
+                ShowPicture(i, recDiagnose.userImage[i], (rr.errors[3 - i] ? "ERROR  " : "") + "expected: " + expected[i] + ", found: " + actual[i]);
             Label1.Text = string.Join(" | ", values);
         }
     }

@@ -143,8 +143,9 @@ Public Class CVisionExecutor
 
         For m = 0 To 3
             ' Results from 1.1 to 1.4 read as stacks of 96 plates. The reading is lowered by 0.2
-            ' on a CPAC_Microplate and by 0.1 on any type but PlateLocator. For example, 1.3 on a
-            ' CPAC_Microplate becomes about 1.1, which Consumable reads as "Plate 96".
+            ' on a CPAC_Microplate and by 0.1 on any type but PlateLocator, and rounded to the
+            ' one-decimal code. For example, 1.3 on a CPAC_Microplate becomes 1.1, which Consumable
+            ' reads as "Plate 96".
             If rfResults(m) >= 1.1 And rfResults(m) <= 1.4 Then
                 If m = 0 Then
                     n = 3
@@ -156,9 +157,9 @@ Public Class CVisionExecutor
                     n = 0
                 End If
                 If _rfDD.LocationType(n) = "CPAC_Microplate" Then
-                    rfResults(m) = rfResults(m) - 0.2
+                    rfResults(m) = Math.Round(rfResults(m) - 0.2, 1)
                 ElseIf _rfDD.LocationType(n) <> "PlateLocator" Then
-                    rfResults(m) = rfResults(m) - 0.1
+                    rfResults(m) = Math.Round(rfResults(m) - 0.1, 1)
                 End If
             End If
         Next
@@ -190,8 +191,6 @@ Public Class CVisionExecutor
         If urExpected IsNot Nothing Then _rr.urExpected = urExpected.Name
         If lrExpected IsNot Nothing Then _rr.lrExpected = lrExpected.Name
 
-        ' RecF is the only place the four flags are reset. CalcHeight and SunkenDeck only ever set
-        ' them.
         _rr.errors(0) = False
         _rr.errors(1) = False
         _rr.errors(2) = False
@@ -473,12 +472,13 @@ Public Class CVisionExecutor
     End Sub
     ''' <summary>
     ''' Compares the measured 384-plate stack height with Maestro's stack count. A mismatch sets
-    ''' errors(0) only, and storeHeight reads that flag. Exceptions are shown to the user and not
+    ''' errors(0) only, cleared first, and storeHeight reads that flag. Exceptions are shown to the user and not
     ''' rethrown, so _heightOf384 keeps its previous value.
     ''' </summary>
     Public Sub CalcHeight(ByVal deckLoc As String)
 
         Dim ExpectedHeight As Integer
+        _rr.errors(0) = False
 
         Try
 
@@ -503,6 +503,7 @@ Public Class CVisionExecutor
         ' The returned array replaces the field. Readers use indices 0 to 3, so it must hold at
         ' least four heights.
         _heightOfSunkenDeck = _sd.Run(True, _brightness, _capture)
+        Array.Clear(_rr.errors, 0, 4)
 
         ' "A1" checks the A0, B0, A1, B1 group. Any other deckLoc checks the C/D group.
         If deckLoc = "A1" Then

@@ -2488,9 +2488,20 @@ Public NotInheritable Class Maestro
             MajorStep = CInt(GetGlobalVariableValue("g_MajorStep"))
             ' Reads the step from g_MajorStep and each location's entry from m_DeckPopulation, so
             ' InitializeDeckData must have run.
-            locationTypes(i) = m_DeckPopulation.DeckList(MajorStep).DeckLayoutList(m_DeckPopulation.LookupDeckNumber(_loc(i))).LocationType.ToString
+            locationTypes(i) = VisionLocationType(m_DeckPopulation.DeckList(MajorStep).DeckLayoutList(m_DeckPopulation.LookupDeckNumber(_loc(i))).LocationType)
         Next
         Return locationTypes
+    End Function
+
+    ' Name: VisionLocationType
+    ' Purpose: names a location type by the family the vision module checks it as
+    Private Function VisionLocationType(ByVal LocationType As eLocationType) As String
+        Select Case LocationType
+            Case eLocationType.CPAC_Microplate96, eLocationType.CPAC_Microplate384 : Return StaticClass.LOCATIONTYPE_CPAC_MICROPLATE
+            Case eLocationType.CPAC_Unused : Return StaticClass.LOCATIONTYPE_CPAC_UNSPECIFIED
+            Case eLocationType.Shaker96, eLocationType.Shaker384, eLocationType.ShakerUnused : Return StaticClass.LOCATIONTYPE_SHAKER
+        End Select
+        Return LocationType.ToString
     End Function
 
     ' Name: GetDeckLocationsNumStackedConsumables

@@ -69,7 +69,6 @@ Public Class VisionMacroTests
 
     <Fact>
     Public Sub SunkenDeckAtC1ChecksEachLocationAgainstItsOwnStackAndIsLogged()
-        Dim connection As String = ConsumablesDatabase.ConnectionString("NGS")
         ' quadrants: upper left flat (0), lower left large holes (3), upper right many small holes (2), lower right few small holes (3)
         Dim frame As Image(Of Bgr, Byte) = Plain(Deck)
         Circles(frame, New Point(40, 290), 2, 3, 60, 28, Hole)
@@ -77,24 +76,34 @@ Public Class VisionMacroTests
         Circles(frame, New Point(360, 290), 2, 3, 60, 20, Hole)
         UseFrame(frame)
         Dim run As AddInHost = VisionRun(("D0", 3), ("C1", 2), ("D1", 3))
-        ' 001's own setting, where CVisionConnectDB takes its connection
-        Dim settings As Type = Type.GetType("DeckConfirmation.Properties.Settings, DeckConfirmation", True)
-        CType(settings.GetProperty("Default").GetValue(Nothing), System.Configuration.ApplicationSettingsBase)("SQLDBConn") = connection
+        LogToDatabase(run)
         run.Maestro.SetGlobalVariableValue("g_VisionDeckLocation", "C1")
-        run.Maestro.SetGlobalVariableValue("g_VisionLogToDatabase", True)
         run.Run("VisionSetCurrentDeckLocationAndConsumable", "VisionSunkenDeckC1", "VisionStoreSunkenDeck", "VisionRelease")
         Assert.Equal(("Vision Test Tips", True), (CStr(run.Global_("g_VisionConsumableName")), CBool(run.Global_("g_VisionOKToProceed_SingleLocation"))))
         Assert.Empty(run.Maestro.Errors)
-        Using cn As New Data.SqlClient.SqlConnection(connection)
+        Assert.Equal(("0|3|2|3", False), Logged("SD", "C1"))
+    End Sub
+
+    ''' <summary>Vision results logged to the SQL stand-in, through 001's own setting, where CVisionConnectDB takes its connection.</summary>
+    Private Shared Sub LogToDatabase(run As AddInHost)
+        Dim settings As Type = Type.GetType("DeckConfirmation.Properties.Settings, DeckConfirmation", True)
+        CType(settings.GetProperty("Default").GetValue(Nothing), System.Configuration.ApplicationSettingsBase)("SQLDBConn") = ConsumablesDatabase.ConnectionString("NGS")
+        run.Maestro.SetGlobalVariableValue("g_VisionLogToDatabase", True)
+    End Sub
+
+    ''' <summary>The value and error flag logged for a feature at a location.</summary>
+    Private Shared Function Logged(feature As String, location As String) As (String, Boolean)
+        Using cn As New Data.SqlClient.SqlConnection(ConsumablesDatabase.ConnectionString("NGS"))
             cn.Open()
-            Dim cmd As New Data.SqlClient.SqlCommand("SELECT ExpectedValue, Error FROM VisionData WHERE Feature = 'SD' AND DeckLocation = @loc", cn)
-            cmd.Parameters.AddWithValue("@loc", "C1")
+            Dim cmd As New Data.SqlClient.SqlCommand("SELECT ExpectedValue, Error FROM VisionData WHERE Feature = @feature AND DeckLocation = @loc", cn)
+            cmd.Parameters.AddWithValue("@feature", feature)
+            cmd.Parameters.AddWithValue("@loc", location)
             Using r = cmd.ExecuteReader()
                 Assert.True(r.Read())
-                Assert.Equal(("0|3|2|3", False), (r.GetString(0), Convert.ToBoolean(r(1))))
+                Return (r.GetString(0), Convert.ToBoolean(r(1)))
             End Using
         End Using
-    End Sub
+    End Function
 
     <Fact>
     Public Sub MissingTipIsDiagnosedAndTheOperatorStopsTheRun()
@@ -112,22 +121,12 @@ Public Class VisionMacroTests
         Assert.Empty(run.Maestro.Errors)
     End Sub
 
-    <Fact>
-    Public Sub RecognitionFlagsTheWrongLocationOfItsGroupOnly()
-        ' the camera sees the group turned a half turn: image upper left a 96 plate (B3), lower left a 384 plate (A3),
-        ' upper right empty deck (B2), lower right a tip box (A2)
-        Dim plate As New Bgr(200, 130, 110), well As New Bgr(90, 60, 50)
-        Dim frame As Image(Of Bgr, Byte) = Plain(New Bgr(80, 80, 80))
-        frame.Draw(New Rectangle(0, 0, 330, 250), plate, -1)
-        Circles(frame, New Point(30, 30), 6, 9, 32, 19, well)
-        frame.Draw(New Rectangle(0, 230, 330, 250), plate, -1)
-        Circles(frame, New Point(25, 265), 10, 14, 20, 13, well)
-        frame.Draw(New Rectangle(310, 230, 330, 250), plate, -1)
-        Circles(frame, New Point(350, 270), 6, 8, 36, 30, well)
+    Private Shared ReadOnly Plate As New Bgr(200, 130, 110), Well As New Bgr(90, 60, 50)
+
+    ''' <summary>Recognition of the group A2 B2 A3 B3 laid out as given (location, consumable, location type, stack), then whether each location may proceed.</summary>
+    Private Shared Function RecognizeGroupA2(frame As Image(Of Bgr, Byte), deck() As (String, String, String, Integer)) As (Proceed As List(Of Boolean), Run As AddInHost)
         UseFrame(frame)
-        ' B2 should hold a 384 plate
-        Dim deck = {("A2", "Vision Test Tips", 1), ("B2", "Vision Test 384", 1), ("A3", "Vision Test 384", 1), ("B3", "Vision Test Plate", 1)}
-        Dim run As AddInHost = VisionRun(deck)
+        Dim run As AddInHost = VisionRun(deck.Select(Function(d) (d.Item1, d.Item2, d.Item4)).ToArray())
         run.Maestro.SetGlobalVariableValue("g_NumberOfMajorSteps", 1)
         run.Maestro.SetGlobalVariableValue("g_StepName1", "Setup")
         run.Maestro.SetGlobalVariableValue("g_ApplicationName", "Vision")
@@ -136,7 +135,7 @@ Public Class VisionMacroTests
         run.Maestro.SetGlobalVariableValue("g_VisionLogToDatabase", False)
         run.Run("InitializeDeckData")
         For Each d In deck
-            run.Maestro.MacroParameterInputs = d.Item1 & "," & d.Item2 & ",PlateLocator,1,False"
+            run.Maestro.MacroParameterInputs = String.Join(",", d.Item1, d.Item2, d.Item3, d.Item4, False)
             run.Run("PopulateDeckLocation")
         Next
         run.Run("VisionRecA2", "VisionStoreRec")
@@ -146,9 +145,38 @@ Public Class VisionMacroTests
             run.Run("VisionOKToProceed_CheckSingleLocation")
             proceed.Add(CBool(run.Global_("g_VisionOKToProceed_SingleLocation")))
         Next
-        Assert.Equal({True, False, True, True}, proceed)
-        Assert.Equal(False, run.Global_("g_VisionSingleLocation_HasRiser"))
         Assert.Empty(run.Maestro.Errors)
+        Return (proceed, run)
+    End Function
+
+    <Fact>
+    Public Sub RecognitionFlagsTheWrongLocationOfItsGroupOnly()
+        ' the camera sees the group turned a half turn: image upper left a 96 plate (B3), lower left a 384 plate (A3),
+        ' upper right empty deck (B2), lower right a tip box (A2)
+        Dim frame As Image(Of Bgr, Byte) = Plain(New Bgr(80, 80, 80))
+        frame.Draw(New Rectangle(0, 0, 330, 250), plate, -1)
+        Circles(frame, New Point(30, 30), 6, 9, 32, 19, Well)
+        frame.Draw(New Rectangle(0, 230, 330, 250), Plate, -1)
+        Circles(frame, New Point(25, 265), 10, 14, 20, 13, Well)
+        frame.Draw(New Rectangle(310, 230, 330, 250), Plate, -1)
+        Circles(frame, New Point(350, 270), 6, 8, 36, 30, Well)
+        ' B2 should hold a 384 plate
+        Dim result = RecognizeGroupA2(frame, {("A2", "Vision Test Tips", "PlateLocator", 1), ("B2", "Vision Test 384", "PlateLocator", 1),
+                                              ("A3", "Vision Test 384", "PlateLocator", 1), ("B3", "Vision Test Plate", "PlateLocator", 1)})
+        Assert.Equal({True, False, True, True}, result.Proceed)
+        Assert.Equal(False, result.Run.Global_("g_VisionSingleLocation_HasRiser"))
+    End Sub
+
+    <Fact>
+    Public Sub RecognitionReadsPlatesByTheFamilyOfTheirLocationType()
+        ' raised nearer the camera, wells look larger: one plate on a CPAC insert (B3, image upper left) reads as a stack
+        ' of three, three plates on a magnet (A3, image lower left) as four; B2 and A2 hold nothing
+        Dim frame As Image(Of Bgr, Byte) = Plain(New Bgr(80, 80, 80))
+        frame.Draw(New Rectangle(0, 0, 330, 250), Plate, -1)
+        Circles(frame, New Point(30, 30), 6, 8, 36, 25, Well)
+        frame.Draw(New Rectangle(0, 230, 330, 250), Plate, -1)
+        Circles(frame, New Point(30, 265), 6, 8, 36, 29, Well)
+        Assert.Equal({True, True, True, True}, RecognizeGroupA2(frame, {("B3", "Vision Test Plate", "CPAC_Microplate96", 1), ("A3", "Vision Test Plate", "Magnet", 3)}).Proceed)
     End Sub
 
     <Fact>
@@ -157,12 +185,17 @@ Public Class VisionMacroTests
         Dim frame As Image(Of Bgr, Byte) = Plain(Deck)
         frame.Draw(New Rectangle(105, 90, 428, 250), Hole, -1)
         UseFrame(frame)
-        Dim run As AddInHost = VisionRun(("C4", 3))
+        Dim run As AddInHost = VisionRun(("C4", 3), ("C2", 2))
         run.Maestro.SetGlobalVariableValue("g_VisionDeckLocation", "C4")
         run.Maestro.SetGlobalVariableValue("g_VisionLogToDatabase", False)
         Assert.Equal({"Height, Deck Location: C4"},
                      RunAnswering(run, "HeightForm", "btnYes", "VisionSetCurrentDeckLocationAndConsumable", "VisionHeight", "VisionStoreHeight", "VisionCheckIfOkToProceed"))
         Assert.Equal("False", run.Global_("g_ApplicationAborted"))
+        ' a later matching height (C2 holds two) is logged without the earlier error
+        LogToDatabase(run)
+        run.Maestro.SetGlobalVariableValue("g_VisionDeckLocation", "C2")
+        run.Run("VisionSetCurrentDeckLocationAndConsumable", "VisionHeight", "VisionStoreHeight")
+        Assert.Equal(("2,2", False), Logged("Height", "C2"))
 
         ' a first reading is taken as it is, a later one is averaged with the stored one
         UseFrame(Plain(New Bgr(60, 120, 180)))
