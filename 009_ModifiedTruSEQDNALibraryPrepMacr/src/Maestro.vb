@@ -56,7 +56,7 @@ Public NotInheritable Class Maestro
         TipsWasteChute = 13
     End Enum
 
-    Private m_PlatformType As PlatformType
+    Private m_PlatformType As PlatformType = PlatformType.SCICLONE
     '---------------------------------------------------------------------------------------------------
     ' global variables used by WORK Dialog form
     Private initialDialog As LEXdlg_Initial_dialog
@@ -3310,6 +3310,7 @@ Public NotInheritable Class Maestro
                 '----------------------------------------------
                 ' consumable height is the total stack because only B0, B1, A0, A1 can accrue sunken deck conflict
                 '----------------------------------------------------------
+                myPosition = New CCoordinate
                 GetDeckInfo(i, layout, numStack, consumableHeight, myPosition)
                 ' Every generated entry starts with g_NumberOfTipBoxPerDeck as its stack count.
                 ' GetDeckInfo does not assign numStacked.

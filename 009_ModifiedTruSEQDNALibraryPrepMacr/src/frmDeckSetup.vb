@@ -99,14 +99,16 @@ Public Class frmSampleInformation
     Friend WithEvents btnCancel As Button
 
     Public Sub New(ByVal numberOfRows As Integer, ByVal numberOfColumns As Integer, ByVal numberOfSamples As Integer, ByVal workbook As String, ByVal plate As String)
-        lblInformation = New Label With {.Name = "lblInformation", .Location = New Point(12, 12), .Size = New Size(376, 100), .Font = New Font("Calibri", 11.0!), _
+        lblInformation = New Label With {.Name = "lblInformation", .Location = New Point(12, 12), .Font = New Font("Calibri", 11.0!), _
             .Text = "Workbook: " & workbook & vbCrLf & "Plate: " & plate & vbCrLf & "Rows: " & numberOfRows & vbCrLf & "Columns: " & numberOfColumns & vbCrLf & "Samples: " & numberOfSamples}
-        btnOK = New Button With {.Name = "btnOK", .Text = "OK", .DialogResult = DialogResult.OK, .Location = New Point(192, 120), .Size = New Size(95, 30)}
-        btnCancel = New Button With {.Name = "btnCancel", .Text = "Cancel", .DialogResult = DialogResult.Cancel, .Location = New Point(293, 120), .Size = New Size(95, 30)}
+        ' as tall as its lines need, wrapped at the dialog's width
+        lblInformation.Size = New Size(376, lblInformation.GetPreferredSize(New Size(376, 0)).Height)
+        btnOK = New Button With {.Name = "btnOK", .Text = "OK", .DialogResult = DialogResult.OK, .Location = New Point(192, lblInformation.Bottom + 8), .Size = New Size(95, 30)}
+        btnCancel = New Button With {.Name = "btnCancel", .Text = "Cancel", .DialogResult = DialogResult.Cancel, .Location = New Point(293, btnOK.Top), .Size = New Size(95, 30)}
         Me.Controls.AddRange(New Control() {lblInformation, btnOK, btnCancel})
         Me.AcceptButton = btnOK
         Me.CancelButton = btnCancel
-        Me.ClientSize = New Size(400, 162)
+        Me.ClientSize = New Size(400, btnOK.Bottom + 12)
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False

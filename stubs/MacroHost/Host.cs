@@ -41,6 +41,11 @@ namespace MileVia.VSTA.MaestroMacroHost
             ePopup,
         }
 
+        // read when the host starts: under Mono, after the SMS alert macro (System.Web, a web request) the
+        // program's appSettings read empty
+        private static readonly System.Collections.Specialized.NameValueCollection Settings;
+        static Application() { Settings = new System.Collections.Specialized.NameValueCollection(ConfigurationManager.AppSettings); }
+
         private Form window;
         private readonly Dictionary<string, Dictionary<string, DeckLocatorVariable>> layouts =
             new Dictionary<string, Dictionary<string, DeckLocatorVariable>>(StringComparer.OrdinalIgnoreCase);
@@ -57,7 +62,7 @@ namespace MileVia.VSTA.MaestroMacroHost
 
         public string QueryMaestroProperty(string Property, string ApplicationName)
         {
-            return ConfigurationManager.AppSettings[Property] ?? "";
+            return Settings[Property] ?? "";
         }
 
         public object GetGlobalVariableValue(string VariableName) { return Globals.GetValue(VariableName); }
@@ -122,12 +127,12 @@ namespace MileVia.VSTA.MaestroMacroHost
 
         public int GetStackedConsumablesAtLocation(string vsLocTag)
         {
-            return DeckPosition(vsLocTag, ConfigurationManager.AppSettings["CurrentLayout"] ?? "Main").NumberOfStackedConsumables;
+            return DeckPosition(vsLocTag, Settings["CurrentLayout"] ?? "Main").NumberOfStackedConsumables;
         }
 
         public bool GetTaughtPosition(string DeckLocation, string TaughtDevice, ref double X, ref double Y, ref double Z)
         {
-            string taught = ConfigurationManager.AppSettings["TaughtPosition." + TaughtDevice + "." + DeckLocation];
+            string taught = Settings["TaughtPosition." + TaughtDevice + "." + DeckLocation];
             if (string.IsNullOrEmpty(taught)) return false;
             double[] xyz = taught.Split(',').Select(v => double.Parse(v, CultureInfo.InvariantCulture)).ToArray();
             X = xyz[0];

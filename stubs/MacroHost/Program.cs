@@ -6,6 +6,7 @@
 // FinishInitialization, then the macros named on the command line (parameterless public Subs), then
 // OnShutdown, and prints the variables, deck layouts and errors the run left.
 // Usage: MaestroMacroHost.exe ADDIN.dll [--input FILE] [--set SCOPE:NAME=VALUE ...] MACRO ...
+//   Inputs and variables apply in the order given: those after a macro apply to the macros after them.
 //   Input file lines: "global|local|parameter NAME = VALUE", "inputs = TEXT" (MacroParameterInputs),
 //   "application = NAME" (CurrentApplicationName), "layout LAYOUT LOCATION = CONSUMABLE [STACK]".
 //   A VALUE may carry a type: short:5, int:5, double:1.5, bool:true (otherwise it is text).
@@ -33,17 +34,14 @@ namespace MileVia.VSTA.MaestroMacroHost
                 return 2;
             }
             var host = new Application();
-            var macros = new System.Collections.Generic.List<string>();
-            for (int i = 1; i < args.Length; i++)
-            {
-                if (args[i] == "--input") foreach (string line in File.ReadAllLines(args[++i])) Apply(host, line);
-                else if (args[i] == "--set") Apply(host, args[++i].Replace(':', ' '));
-                else macros.Add(args[i]);
-            }
             IEntryPointContract addIn = Load(host, Assembly.LoadFrom(args[0]));
             int failed = 0;
-            foreach (string macro in macros)
+            for (int i = 1; i < args.Length; i++)
             {
+                if (args[i] == "--input") { foreach (string line in File.ReadAllLines(args[++i])) Apply(host, line); continue; }
+                // only the scope's colon separates: a typed value keeps its own
+                if (args[i] == "--set") { int colon = args[++i].IndexOf(':'); Apply(host, colon < 0 ? args[i] : args[i].Remove(colon, 1).Insert(colon, " ")); continue; }
+                string macro = args[i];
                 Console.WriteLine("run " + macro);
                 try { Run(addIn, macro); }
                 catch (Exception e)

@@ -86,7 +86,7 @@ namespace CsTests
         {
             double x = 0, y = 0, z = 0;
             Assert.True(addIn.GetTaughtPosition("B1", "MainArray", ref x, ref y, ref z));
-            Assert.Equal((250.5, 50.25, 12.0), (x, y, z));
+            Assert.Equal((250.5, 50.25, -20.0), (x, y, z));
             x = -1;
             Assert.False(addIn.GetTaughtPosition("Z9", "MainArray", ref x, ref y, ref z));
             Assert.Equal(-1, x);

@@ -16,14 +16,26 @@ Public Class DeckMacroTests
         Assert.Equal("Deck Test Plate", b2.Material.Consumable.ConsumableName)
         Assert.Equal("Samples", b2.ValueDesignation)
 
+        ' the whole deck, rows A to D by columns 1 to 5, is saved: D2 changed and A5 removed come back
+        For Each location As String In {"D2", "A5"}
+            run.Maestro.SetParameterVariableValue("p_DeckID", location)
+            run.Run("UpdateConsumableOnDeck")
+        Next
         run.Run("SaveDeckLayout")
-        run.Run("RemoveDeckMaterialFromLayout")
+        run.Maestro.SetParameterVariableValue("p_NewConsumableName", "Deck Test Tips")
+        run.Maestro.SetParameterVariableValue("p_DeckID", "D2")
+        run.Run("UpdateConsumableOnDeck")
+        For Each location As String In {"A5", "B2"}
+            run.Maestro.SetParameterVariableValue("p_DeckID", location)
+            run.Run("RemoveDeckMaterialFromLayout")
+        Next
         Assert.Equal("", run.Maestro.GetDeckVarIDAtLocation("B2", "MainLayout"))
         run.Run("ResetDeckLayout")
-        Assert.Equal("Deck Test Plate", run.Maestro.GetDeckVarIDAtLocation("B2", "MainLayout"))
+        Assert.Equal({"Deck Test Plate", "Deck Test Plate", "Deck Test Plate"}, {"B2", "D2", "A5"}.Select(Function(l) run.Maestro.GetDeckVarIDAtLocation(l, "MainLayout")))
         Assert.Equal("PlateNameB2", run.Maestro.DeckPosition("B2", "MainLayout").ValueDesignation)
 
         run.Maestro.SetParameterVariableValue("p_NewConsumableName", "No Such Plate")
+        run.Maestro.SetParameterVariableValue("p_DeckID", "B2")
         run.Run("UpdateConsumableOnDeck")
         Assert.Equal("Deck Test Plate", run.Maestro.GetDeckVarIDAtLocation("B2", "MainLayout"))
         Assert.Empty(run.Maestro.Errors)
@@ -75,7 +87,7 @@ Public Class DeckMacroTests
     Public Sub ReservedTipBoxComesFromTheLayoutAndTaughtPositions()
         Dim run As New AddInHost
         Dim tips As New MileVia.VSTA.MaestroMacroHost.clsConsumable With {.ConsumableName = "Deck Test Tips"}
-        For Each location As String In {"A0", "A1"}
+        For Each location As String In {"A0", "A1", "B0", "B1"}
             run.Maestro.AddDeckMaterialToNamedLayout(location, tips, "Tips " & location, "MainLayout", "", 3)
         Next
         run.Maestro.SetGlobalVariableValue("g_MainLayout", "MainLayout")
@@ -85,6 +97,12 @@ Public Class DeckMacroTests
         run.Maestro.SetLocalVariableValue("l_NumberOfTipBoxPerDeck", 3)
         run.Run("ResetTipBoxObject", "GetNextAvailableTipBoxLocation")
         Assert.Equal((143, "A1", 3), (CInt(run.Global_("g_ReservedTipBoxYOffset")), CStr(run.Global_("g_SpareTipBoxIndexHolderLocation")), CInt(run.Local_("l_NumberOfTipBoxPerDeck"))))
+
+        ' two boxes at B0: B1, taught 32 lower than A1 (the host's config), picks below -82 and does not conflict
+        run.Maestro.SetGlobalVariableValue("g_SpareTipBoxIndexHolderLocation", "B0")
+        run.Maestro.SetLocalVariableValue("l_NumberOfTipBoxPerDeck", 2)
+        run.Run("ResetTipBoxObject", "GetNextAvailableTipBoxLocation")
+        Assert.Equal((143, "B1", 2), (CInt(run.Global_("g_ReservedTipBoxYOffset")), CStr(run.Global_("g_SpareTipBoxIndexHolderLocation")), CInt(run.Local_("l_NumberOfTipBoxPerDeck"))))
         Assert.Empty(run.Maestro.Errors)
     End Sub
 End Class
