@@ -188,7 +188,13 @@ namespace SqlServerStandIn
                     else affected += r.RowsAffected;
                 }
             }
-            catch (SqlError e) { e.Procedure = name; throw; }
+            catch (SqlError e)
+            {
+                // the first error ends the procedure and rolls back the transaction it began (SET XACT_ABORT ON)
+                e.Procedure = name;
+                try { Run(c, "ROLLBACK", null); } catch (SqliteException) { }
+                throw;
+            }
             return new List<Result> { last ?? new Result { RowsAffected = affected } };
         }
 
@@ -398,7 +404,9 @@ namespace SqlServerStandIn
         private static string Translate(string statement)
         {
             string s = statement.Trim().TrimEnd(';').Trim();
-            if (s.Length == 0 || Regex.IsMatch(s, @"^SET\s+(NOCOUNT|ANSI_\w+|QUOTED_IDENTIFIER)\b", RegexOptions.IgnoreCase)) return null;
+            if (s.Length == 0 || Regex.IsMatch(s, @"^SET\s+(NOCOUNT|ANSI_\w+|QUOTED_IDENTIFIER|XACT_ABORT)\b", RegexOptions.IgnoreCase)) return null;
+            var tran = Regex.Match(s, @"^(BEGIN|COMMIT|ROLLBACK)\s+TRAN(SACTION)?\b", RegexOptions.IgnoreCase);
+            if (tran.Success) return tran.Groups[1].Value.ToUpperInvariant();
             s = Regex.Replace(s, @"\[dbo\]\.|\bdbo\.", "", RegexOptions.IgnoreCase);
             s = Regex.Replace(s, @"(?<![\w'])N'", "'");
             s = Regex.Replace(s, @"\bISNULL\s*\(", "IFNULL(", RegexOptions.IgnoreCase);

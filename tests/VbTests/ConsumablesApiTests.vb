@@ -56,11 +56,25 @@ Public Class ConsumablesApiTests
     End Sub
 
     <Fact>
-    Public Sub DuplicateNameIsRefusedByTheDatabase()
+    Public Sub DuplicateNameIsRefusedByTheDatabaseAndLeavesTheConsumableEditable()
         Dim api As New clsConsumablesAPI
         api.AddConsumable(Plate("Unique Plate"))
         Dim e = Assert.ThrowsAny(Of Exception)(Sub() api.AddConsumable(Plate("UNIQUE PLATE")))
         Assert.Contains("IX_ConsumablesName", e.Message)
+
+        ' a rename to that name is refused; the corrected rename saves, archiving revision 1 once, and delete works
+        api.AddConsumable(Plate("Renamed Plate"))
+        Dim renamed As New clsConsumable, now As New clsConsumable, rev1 As New clsConsumable
+        api.Get_Consumable(ConsumablesEditorTests.FindConsumable("Renamed Plate").ConsumableID, renamed)
+        renamed.ConsumableName = "Unique Plate"
+        Assert.Contains("IX_ConsumablesName", Assert.ThrowsAny(Of Exception)(Sub() api.UpdateConsumable(renamed)).Message)
+        renamed.ConsumableName = "Renamed Plate 2"
+        api.UpdateConsumable(renamed)
+        api.Get_Consumable(renamed.ConsumableID, now)
+        api.Get_ArchivedConsumable(renamed.ConsumableID, 1, rev1)
+        Assert.Equal(("Renamed Plate 2", "Renamed Plate"), (now.ConsumableName, rev1.ConsumableName))
+        api.Delete_Consumable(renamed.ConsumableID)
+        Assert.Null(ConsumablesEditorTests.FindConsumable("Renamed Plate 2"))
     End Sub
 
     <Theory>

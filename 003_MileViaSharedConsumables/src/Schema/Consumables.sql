@@ -305,6 +305,9 @@ CREATE PROCEDURE dbo.sp_Update_Consumable @ConsumableID int, @Name nvarchar(100)
 AS
 BEGIN
   SET NOCOUNT ON;
+  -- the archive copy and the change succeed or fail together: a refused change leaves no archive row
+  SET XACT_ABORT ON;
+  BEGIN TRANSACTION;
   INSERT INTO dbo.ConsumablesArchive SELECT * FROM dbo.Consumables WHERE ConsumableID = @ConsumableID;
   UPDATE dbo.Consumables SET vchName = @Name, ConsumableCategoryID = @CategoryID, ConsumableDensityID = @DensityID, WellsBottomShapeID = @BottomShapeID,
     WellsShapeID = @WellsShapeID, ManufacturerID = @ManufacturerID, bReadOnly = @ReadOnly, rRowOffset = @RowOffset, rColumnOffset = @ColumnOffset, rWidth = @Width, rLength = @Length,
@@ -313,14 +316,18 @@ BEGIN
     rInsideLength = @ReservoirInsideLength, UserName = @UserName, dtTimeStamp = @DateTimeStamp, Comment = @Comment, bSource = @Source,
     bDestination = @Destination, rTopWidth = @TopWidth, rTopLength = @TopLength, rTopHeight = @TopHeight, Revision = Revision + 1
   WHERE ConsumableID = @ConsumableID;
+  COMMIT TRANSACTION;
 END
 GO
 CREATE PROCEDURE dbo.sp_Delete_Consumable @ConsumableID int
 AS
 BEGIN
   SET NOCOUNT ON;
+  SET XACT_ABORT ON;
+  BEGIN TRANSACTION;
   INSERT INTO dbo.ConsumablesArchive SELECT * FROM dbo.Consumables WHERE ConsumableID = @ConsumableID;
   DELETE FROM dbo.Consumables WHERE ConsumableID = @ConsumableID;
+  COMMIT TRANSACTION;
 END
 GO
 CREATE PROCEDURE dbo.p_get_foreign_keys_and_add_consumable @ConsumableID nvarchar(50), @Name nvarchar(100), @Category nvarchar(50), @Density nvarchar(50),
@@ -347,6 +354,8 @@ CREATE PROCEDURE dbo.p_get_foreign_keys_and_Update_Consumable @ConsumableID int,
 AS
 BEGIN
   SET NOCOUNT ON;
+  SET XACT_ABORT ON;
+  BEGIN TRANSACTION;
   INSERT INTO dbo.ConsumablesArchive SELECT * FROM dbo.Consumables WHERE ConsumableID = @ConsumableID;
   UPDATE dbo.Consumables SET vchName = @Name,
     ConsumableCategoryID = (SELECT ConsumableCategoryID FROM dbo.ConsumableCategories WHERE vchName = @Category),
@@ -360,6 +369,7 @@ BEGIN
     rInsideLength = @ReservoirInsideLength, UserName = @UserName, dtTimeStamp = @DateTimeStamp, Comment = @Comment, bSource = @Source,
     bDestination = @Destination, rTopWidth = @TopWidth, rTopLength = @TopLength, rTopHeight = @TopHeight, Revision = Revision + 1
   WHERE ConsumableID = @ConsumableID;
+  COMMIT TRANSACTION;
 END
 GO
 CREATE PROCEDURE dbo.sp_InsertIntoEditLog @Table nvarchar(50), @Action nvarchar(50), @UserName nvarchar(50), @LogEntry nvarchar(500), @DateTimeStamp datetime, @Source int
