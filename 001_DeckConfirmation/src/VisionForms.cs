@@ -117,17 +117,17 @@ namespace DeckConfirmation
         }
     }
 
-    /// <summary>Notch check of a 96 plate: the four views the check looked at.</summary>
+    /// <summary>Notch check of a 96 plate: the four corners the check looked at, in the order StoreNotch hands them (the crop's lower-right, upper-right, lower-left, upper-left quadrant), captioned as the operator sees the deck.</summary>
     public class Notch96Form : VisionResultForm
     {
         public Notch96Form() : base("Notch96Form", "Notch Issue", 4) { }
 
         public void ShowNotchVF(CVisionFeature vfd)
         {
-            ShowPicture(0, vfd.Image0, "Lower right");
-            ShowPicture(1, vfd.Image1, "Upper right");
-            ShowPicture(2, vfd.Image2, "Lower left");
-            ShowPicture(3, vfd.Image3, "Upper left");
+            ShowPicture(0, vfd.Image0, "Upper left");
+            ShowPicture(1, vfd.Image1, "Lower left");
+            ShowPicture(2, vfd.Image2, "Upper right");
+            ShowPicture(3, vfd.Image3, "Lower right");
             Label1.Text = vfd.ExpectedOrActualValues;
         }
     }
