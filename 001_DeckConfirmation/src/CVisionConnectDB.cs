@@ -132,12 +132,14 @@ namespace DeckConfirmation
                 }
 
                 // Insert the database information
-                InsertVisionDataIntoDB(ref vfObj, DBConn, err);
+                if (InsertVisionDataIntoDB(ref vfObj, DBConn, err) == 0)
+                    throw new InvalidOperationException("CConnectDB::InsertVisionDataIntoDB - no row was inserted");
 
             }
             catch (Exception e)
             {
                 err = err + ":" + e.Message; 
+                throw new InvalidOperationException(err, e);
             }
         }
 

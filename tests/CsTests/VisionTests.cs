@@ -73,6 +73,9 @@ namespace CsTests
                     Assert.Equal((64, 48, 30.0), (stored.Width, stored.Height, stored[5, 5].Red));
                 }
             }
+            // a catalog without VisionData: the insert fails and the caller is told
+            DeckConfirmation.Properties.Settings.Default.SQLDBConn = VisionSupport.ConnectionString("Consumables");
+            Assert.Throws<InvalidOperationException>(() => new CVisionConnectDB().UpdateVisionDataTable("ignored", feature, ""));
         }
 
         [Fact]
