@@ -68,6 +68,7 @@ namespace DeckConfirmation
             double avgGreen = 0.0;
             double avgRed = 0.0;
             bool first = true;
+            int count = 1;
 
             for (int cols = 0; cols<img.Cols; cols++)
             {
@@ -85,9 +86,10 @@ namespace DeckConfirmation
                     }
                     else
                     {
-                        avgBlue = (avgBlue + avgPixel.MCvScalar.v0) / 2;
-                        avgGreen = (avgGreen + avgPixel.MCvScalar.v1) / 2;
-                        avgRed = (avgRed + avgPixel.MCvScalar.v2) / 2;
+                        count++;
+                        avgBlue = avgBlue + (avgPixel.MCvScalar.v0 - avgBlue) / count;
+                        avgGreen = avgGreen + (avgPixel.MCvScalar.v1 - avgGreen) / count;
+                        avgRed = avgRed + (avgPixel.MCvScalar.v2 - avgRed) / count;
                     }
                 }
             }

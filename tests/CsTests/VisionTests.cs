@@ -44,7 +44,7 @@ namespace CsTests
             lighting.Init(new ValueClass());
             string colour = "", quadrants = "";
             lighting.ProcessLightingEvaluation(99, null, ref colour, ref quadrants);
-            Assert.Equal("200,200,200", colour);
+            Assert.Equal("95,140,185", colour);
             Assert.Contains("UL:60,120,180", quadrants.Replace(" ", ""));
             Assert.Contains("LR:200,200,200", quadrants.Replace(" ", ""));
         }
