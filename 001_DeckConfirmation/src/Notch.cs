@@ -823,6 +823,7 @@ namespace DeckConfirmation
         /// </summary>
         public int GetSide4(Image<Gray, byte> canny, bool left)
         {
+            Image<Gray, byte> src = canny.Copy();
             for (int z = 0; z < canny.Width / 8; z++)
             {
                 int k;
@@ -830,7 +831,7 @@ namespace DeckConfirmation
                     k = (canny.Width / 8) - z + 1;
                 else
                     k = ((canny.Width / 8) * 7) + z - 1;
-                MCvScalar px = canny.GetPixelColor(new Point(k, canny.Height / 4)).MCvScalar;
+                MCvScalar px = src.GetPixelColor(new Point(k, canny.Height / 4)).MCvScalar;
                 // Each right-side probe is drawn at 255 onto the canny image passed in, so the
                 // caller's image carries these dots afterwards.
                 if(!left)
@@ -865,6 +866,7 @@ namespace DeckConfirmation
         /// </summary>
         public int GetSide96(Image<Gray, byte> canny, bool left)
         {
+            Image<Gray, byte> src = canny.Copy();
             for (int z = 0; z < canny.Width / 8; z++)
             {
                 int k;
@@ -872,7 +874,7 @@ namespace DeckConfirmation
                     k = (canny.Width / 8) - z + 1;
                 else
                     k = ((canny.Width / 8) * 7) + z - 1;
-                MCvScalar px = canny.GetPixelColor(new Point(k, canny.Height / 4)).MCvScalar;
+                MCvScalar px = src.GetPixelColor(new Point(k, canny.Height / 4)).MCvScalar;
                 if (!left)
                     canny.Draw(new CircleF(new Point(k, canny.Height / 4), 1), new Gray(255), 1);
                 if (px.v0 > 200)
@@ -986,10 +988,10 @@ namespace DeckConfirmation
                     Xs.Add(r.X + (r.Size.Width / 2));
                     Ys.Add(r.Y + (r.Size.Height / 2));
                 }
-                // With no matched wells this returns 0.
+                // With no matched wells this returns -1.
                 if (Xs.Count < 1)
                 {
-                    return 0;
+                    return -1;
                 }
 
                 int clx = 0;

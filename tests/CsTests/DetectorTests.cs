@@ -98,6 +98,8 @@ namespace CsTests
             Assert.NotNull(notch.getDiagnose().userImage[0]);
             VisionSupport.UseFrames(Plate96(false));
             Assert.Equal(-1, notch.Run(true, StaticClass.PLATE_96, 0, 99, null, 1));
+            VisionSupport.UseFrames(VisionSupport.Plain(new Bgr(110, 110, 110)));   // no plate, no wells
+            Assert.Equal(-1, notch.Run(true, StaticClass.PLATE_96, 0, 99, null, 1));
         }
     
         [Fact]
