@@ -269,6 +269,7 @@ namespace DeckConfirmation
                     consumableType = RecReservior_1Well(canny, ColorAverage1, ref vertLines);
                     if (_diagnose)
                     {
+                        _rD.edgeImage[_four] = canny;
                         DrawEdgeImgEdge(vertLines);
                         DrawUserImgEdge(vertLines);
                     }
@@ -354,8 +355,11 @@ namespace DeckConfirmation
                     }
 
 
-                    // Average throws InvalidOperationException if no box passed the squareness
-                    // test.
+                    // A location where no box passed the squareness test is treated as empty.
+                    if (AreaList.Count == 0)
+                    {
+                        return StaticClass.NO_CONSUMABLE;
+                    }
                     double Average = AreaList.Average();
                     // Walks backwards so a removal does not skip the next box; AreaList and finalRects
                     // stay parallel.
@@ -770,7 +774,7 @@ namespace DeckConfirmation
                 // at 3/5 height, so one edge can add duplicates and produce zero gaps.
                 if (canny.GetPixelColor(new Point(i, canny.Height / 2)).MCvScalar.v0 > 200 )
                 {
-                    for (int j = (i - 2); j < i + 3; j++)
+                    for (int j = (i - 2); j < i + 3 && j < canny.Width; j++)
                     {
 
                         if (j < 0 )
@@ -907,6 +911,10 @@ namespace DeckConfirmation
 
         private void DisplayOverlay(ref LineSegment2D[] lineSegs, bool success)
         {
+            if (!_diagnose)
+            {
+                return;
+            }
 
             foreach (LineSegment2D line2D in lineSegs)
             {

@@ -125,6 +125,12 @@ namespace CsTests
             // slots by StaticClass.LeftTopOrigin: image upper left, lower left, upper right, lower right
             Assert.Equal(new[] { StaticClass.PLATE_96_1, StaticClass.PLATE_384, StaticClass.NO_CONSUMABLE, StaticClass.TIPBOX }, found);
             Assert.NotNull(rec.getDiagnose().userImage[(int)StaticClass.LeftTopOrigin.quad4]);
+
+            frame = VisionSupport.Plain(new Bgr(80, 80, 80));
+            frame.Draw(new Rectangle(40, 30, 240, 180), new Bgr(230, 230, 230), -1);   // upper left: single-well reservoir
+            VisionSupport.UseFrames(frame);
+            rec.SetExpectedData(StaticClass.RESERVOIR_1, StaticClass.PLATE_96, StaticClass.PLATE_96, StaticClass.PLATE_96, clear, clear, clear, clear);
+            Assert.Equal(StaticClass.RESERVOIR_1, rec.Run(true, 99, null, details)[(int)StaticClass.LeftTopOrigin.quad1]);
         }
     }
 }
