@@ -255,6 +255,7 @@ namespace DeckConfirmation
                     // Only an empty frame recreates the camera, and the new capture goes back to
                     // the caller through ref. A dark frame is simply queried again on the same
                     // capture.
+                    capture.Dispose();
                     capture = new Emgu.CV.Capture(); // try reinitializing the camera.
                     ++smallimgcount;
                 }
