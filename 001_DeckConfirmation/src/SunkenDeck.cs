@@ -180,9 +180,8 @@ namespace DeckConfirmation
                     }
                 }
 
-                // Average() throws InvalidOperationException if no rectangle passed the squareness
-                // filter.
-                double avg = filteredSizes.Average();
+                // When no rectangle passed the squareness filter the average is taken as 0.
+                double avg = filteredSizes.Count > 0 ? filteredSizes.Average() : 0;
                 if (_diagnose)
                 {
                     _sDia.sizes[_four] = avg;
