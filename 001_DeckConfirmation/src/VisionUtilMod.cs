@@ -38,8 +38,10 @@ namespace DeckConfirmation
         {
             try
             {
-                Image image = Image.FromFile(imagePath);
-                ImageToByte(image, ref imageByteArray);
+                using (Image image = Image.FromFile(imagePath))
+                {
+                    ImageToByte(image, ref imageByteArray);
+                }
             }
             catch (Exception)
             {
@@ -113,12 +115,13 @@ namespace DeckConfirmation
         {
             try
             {
-                FileStream fs = new FileStream(fileName, FileMode.OpenOrCreate, FileAccess.Write);
+                FileStream fs = new FileStream(fileName, FileMode.Create, FileAccess.Write);
                 fs.Write(byteArray, 0, byteArray.Length);
                 fs.Close();
             }
             catch (Exception)
             {
+                throw;
             }
         }
 
