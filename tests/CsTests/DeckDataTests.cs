@@ -6,7 +6,7 @@ using Xunit;
 
 namespace CsTests
 {
-    /// <summary>G10 (consumables manager through 003 and the SQL stand-in) and G11 (deck-location XML).</summary>
+    /// <summary>The consumables manager through 003 and the SQL stand-in, and the deck-location XML.</summary>
     public class DeckDataTests
     {
         private static void Add(string name, string category, string density)

@@ -7,7 +7,7 @@ using Xunit;
 
 namespace CsTests
 {
-    /// <summary>G4-G7: the deck checks on frames drawn as the camera would see the deck.</summary>
+    /// <summary>The deck checks on frames drawn as the camera would see the deck.</summary>
     [Trait("Category", "Vision")]
     public class DetectorTests
     {

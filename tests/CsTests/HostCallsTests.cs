@@ -22,7 +22,7 @@ namespace CsTests
         public void CopyInputsToGlobal() { SetGlobalVariableValue("g_Inputs", MacroParameterInputs); }
     }
 
-    /// <summary>F1 on the 008 side: the proxies reach the host stand-in's object model.</summary>
+    /// <summary>The 008 side of the host: the proxies reach the host stand-in's object model.</summary>
     public class HostCallsTests
     {
         private readonly Host.Application host = new Host.Application();

@@ -12,7 +12,7 @@ using Xunit;
 
 namespace CsTests
 {
-    /// <summary>G1, G2, G8, G9, G12: frames through the camera stand-in, logging, windows and helpers (001).</summary>
+    /// <summary>Frames through the camera stand-in, logging, windows and helpers (001).</summary>
     [Trait("Category", "Vision")]
     public class VisionTests
     {

@@ -1,6 +1,6 @@
 Imports MileVia.Shared.Consumables
 
-''' <summary>B1-B5: the consumables API (003 as a library) against the SQL stand-in, and the well geometry.</summary>
+''' <summary>The consumables API (003 as a library) against the SQL stand-in, and the well geometry.</summary>
 Public Class ConsumablesApiTests
     Public Sub New()
         ConsumablesDatabase.Prepare()

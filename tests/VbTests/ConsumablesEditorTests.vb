@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports MileVia.Shared.Consumables
 
-''' <summary>A1-A6: the consumables editor (frmMain, frmConsumable) against the SQL stand-in, behind the login gate.</summary>
+''' <summary>The consumables editor (frmMain, frmConsumable) against the SQL stand-in, behind the login gate.</summary>
 Public Class ConsumablesEditorTests
     Public Sub New()
         ConsumablesDatabase.Prepare()

@@ -3,7 +3,7 @@ Imports MileVia.Shared.Consumables
 Imports MileVia.Shared.GeneralInterfaces
 Imports Host = MileVia.VSTA.MaestroMacroHost
 
-''' <summary>E1, E2 (007 against the host stand-in's pool and persist object) and B5's Save/Load.</summary>
+''' <summary>007 against the host stand-in's pool and persist object, and the consumables' Save/Load.</summary>
 Public Class DeckLocParamTests
     Private ReadOnly maestro As New Host.Application
     Private ReadOnly file As String = IO.Path.GetTempFileName()

@@ -1,4 +1,4 @@
-''' <summary>H9, H10, H12: deck layout macros of the real add-in against the host stand-in's named layouts and the consumables database.</summary>
+''' <summary>Deck layout macros of the real add-in against the host stand-in's named layouts and the consumables database.</summary>
 Public Class DeckMacroTests
     Public Sub New()
         ConsumablesDatabase.Prepare()

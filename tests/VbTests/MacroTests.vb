@@ -1,4 +1,4 @@
-''' <summary>F1, F2, H1, H2, H7, H8: macros of the real add-in, run by name in the host stand-in, dialogs answered as an operator would.</summary>
+''' <summary>Macros of the real add-in, run by name in the host stand-in, dialogs answered as an operator would.</summary>
 Public Class MacroTests
 
     <Fact>

@@ -2,7 +2,7 @@ Imports System.IO
 Imports MileVia.Shared.ConsumablesSecurity
 Imports MileVia.Shared.Encryption
 
-''' <summary>D1: no licence file is made, so security stays on and the login gate decides.</summary>
+''' <summary>No licence file is made, so security stays on and the login gate decides.</summary>
 Public Class SecurityTests
     Implements IDisposable
 

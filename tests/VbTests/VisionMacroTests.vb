@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports Emgu.CV
 Imports Emgu.CV.Structure
 
-''' <summary>H11: the Vision* macros of the real add-in in the host stand-in, on camera frames written for the camera stand-in.</summary>
+''' <summary>The Vision* macros of the real add-in in the host stand-in, on camera frames written for the camera stand-in.</summary>
 <Trait("Category", "Vision")>
 Public Class VisionMacroTests
     Private Shared ReadOnly Deck As New Bgr(190, 190, 190)

@@ -1,4 +1,4 @@
-''' <summary>H3-H6: the workbook macros of the real add-in, reading .xlsx files through the Excel stand-in, and the SMS alert.</summary>
+''' <summary>The workbook macros of the real add-in, reading .xlsx files through the Excel stand-in, and the SMS alert.</summary>
 Public Class WorkbookMacroTests
 
     Private Shared Function Sheet(ParamArray cells() As Object) As Dictionary(Of (Integer, Integer), Object)
