@@ -245,14 +245,14 @@ namespace DeckConfirmation
             // detection.
             if (expConsumableType != StaticClass.TIPBOX)
             {
-                double typeCheeck = CheckForMissingOrUnexpectedConsumables(expConsumableType, expColor,
+                double typeCheck = CheckForMissingOrUnexpectedConsumables(expConsumableType, expColor,
                     ColorAverage1, rfDD.LocationType[rfDD.CurrIndex],
                     rfDD.numConsumables[rfDD.CurrIndex]);
 
                 // -1 means colour gave no verdict, so shape detection decides.
-                if (typeCheeck != -1)
+                if (typeCheck != -1)
                 {
-                    return typeCheeck;
+                    return typeCheck;
                 }
             }
             // now check consumables that have circles 96s well plates

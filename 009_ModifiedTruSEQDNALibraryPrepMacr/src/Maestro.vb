@@ -2971,8 +2971,8 @@ Public NotInheritable Class Maestro
         Try
             ' The first macro parameter names the globals, e.g. A2 → g_VisionLighting_A2 and
             ' g_VisionLighting_A2Quads.
-            Dim strStuff() As String = Split(MacroParameterInputs, ",")
-            Dim loc As String = strStuff(0)
+            Dim macroInputs() As String = Split(MacroParameterInputs, ",")
+            Dim loc As String = macroInputs(0)
 
             Dim strLighting As String
             Dim strSplit() As String
