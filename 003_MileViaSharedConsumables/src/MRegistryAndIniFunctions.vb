@@ -158,6 +158,7 @@ ErrHandler:
         Catch e As Exception
             ErrInfo = e.Message
         Finally
+            If Not (SubKey Is Nothing) Then SubKey.Close()
             ' Finally also runs after Catch. Only a missing or empty value with no exception gets
             ' this message.
             If ErrInfo = "" And SubKeyValue = "" Then
@@ -247,6 +248,8 @@ ByVal RegType As RegistryValueKind) As Boolean
             MsgBox("Error Description: " & e.Message & Chr(13) & Chr(13) & "Error: Writing Registry Value" _
                        & Chr(13) & Chr(13) & "Write down this information and contact Customer Support.")
             Return False
+        Finally
+            If Not (SubKey Is Nothing) Then SubKey.Close()
         End Try
 
     End Function
