@@ -43,13 +43,17 @@ Imports System.Runtime.InteropServices
         Consumable.T2StackingHeight = CSng(row("rT2StackingHeight").ToString)
         Consumable.T2StackingOffset = CSng(row("rT2StackingOffset").ToString)
         Consumable.ReadOnly = CBool(row("bReadOnly").ToString)
-        ' Inside length and width may be NULL. When they are, the target keeps whatever value
-        ' it already had, so a reused object can carry stale numbers.
+        ' Inside length and width may be NULL. When they are, the target value is reset to
+        ' the default for its type.
         If IsDBNull(row("rInsideLength")) = False Then
             Consumable.InsideLength = CSng(row("rInsideLength").ToString)
+        Else
+            Consumable.InsideLength = Nothing
         End If
         If IsDBNull(row("rInsideWidth")) = False Then
             Consumable.InsideWidth = CSng(row("rInsideWidth").ToString)
+        Else
+            Consumable.InsideWidth = Nothing
         End If
         Consumable.ConsumableUserName = row("UserName").ToString
         Consumable.IsValidSource = CBool(row("bSource").ToString)
