@@ -487,7 +487,9 @@ Friend Class clsDBInterface
                 sLoginName = DEFAULT_USERNAME
                 sLoginPassword = DEFAULT_PASSWORD
                 sDbname = DEFAULT_DSNNAME
-                cnConsumables.ConnectionString = "DSN=" & sDbname & "," & sLoginName & "," & sLoginPassword
+                cnConsumables.ConnectionString = "Persist Security Info=False;Integrated Security=false;Data Source=" & sServername & _
+                                ";Initial Catalog=" & sDbname & ";User Id=" & sLoginName & _
+                                ";Password=" & sLoginPassword & ";"
                 cnConsumables.Open()
             Else
                 ' assume no integrated security

@@ -27,6 +27,20 @@ Public Class ConsumablesApiTests
         Assert.Equal(enumAccessoryType.TIP_WASH, accessories(2).AccessoryType)
         Assert.True(accessories(2).TopClearanceNeeded)
         Assert.Equal(1.0F, accessories(2).RearSkirt)
+
+        ' with no login stored, the built-in account opens the database (the key named as 003 names it: Mono keeps values per path string)
+        Using login As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\SECURE\DalroVia\Consumables\Database\", True)
+            Dim name As Object = login.GetValue("LoginName"), password As Object = login.GetValue("Password")
+            login.DeleteValue("LoginName")
+            login.DeleteValue("Password")
+            Try
+                Call New clsConsumablesAPI().Get_All_Consumables(consumables)
+            Finally
+                login.SetValue("LoginName", name)
+                login.SetValue("Password", password)
+            End Try
+        End Using
+        Assert.Contains(consumables.Skip(1), Function(c) c.ConsumableName = "Listed Plate")
     End Sub
 
     <Fact>
