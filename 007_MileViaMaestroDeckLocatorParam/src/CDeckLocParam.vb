@@ -262,7 +262,7 @@ Public Class CDeckLocParam
 		Dim strDeckElemVariableID As String
 
 		strDeckElemVariableID = roPersistObject.LoadStringField(DECK_ELEMENT_ID)
-		' The sentinel and a missing pool both leave the current variable untouched. Set
+		' The sentinel clears the current variable; a missing pool leaves it untouched. Set
 		' VariablesPoolToUse before calling Load, or a saved ID is ignored.
 		If strDeckElemVariableID <> NO_ITEM_SELECTED Then
 			If m_MyVariablesPool IsNot Nothing Then
@@ -270,6 +270,8 @@ Public Class CDeckLocParam
 				' cast throws.
 				m_DeckLocVariable = CType(m_MyVariablesPool.LookupVariableWithID(strDeckElemVariableID), IVDeckLocatorVariable)
 			End If
+		Else
+			m_DeckLocVariable = Nothing
 		End If
 
 	End Sub

@@ -77,6 +77,8 @@ Public Class DeckLocParamTests
         Assert.True(loaded.CompareTo(param))
         reader.BeginObjectLoad("Empty")
         Assert.Equal("[[[[---NONE---]]]]", reader.LoadStringField("DeckVariableID"))
+        loaded.Load(reader)
+        Assert.Null(loaded.AssociatedVariable)
     End Sub
 
     <Fact>
