@@ -33,11 +33,14 @@ Public Class CAppDBData
         Dim dataReader As SqlClient.SqlDataReader
 
         dataReader = m_AppObj.GetFileFromDB(appName)
-        ' Read's result is not checked, so with no matching row GetValue throws.
-        dataReader.Read()
-        fileBytes = CType(dataReader.GetValue(5), Byte())
-        dataReader.Close()
-        Me.CloseDBConnection()
+        Try
+            ' Read's result is not checked, so with no matching row GetValue throws.
+            dataReader.Read()
+            fileBytes = CType(dataReader.GetValue(5), Byte())
+        Finally
+            dataReader.Close()
+            Me.CloseDBConnection()
+        End Try
 
         UtilMod.ByteToFile(fileName, fileBytes)
 
@@ -55,7 +58,7 @@ Public Class CAppDBData
 
     ''' <summary>
     ''' Saves only the changed pages and stops at the first error. Returns False for an empty list,
-    ''' an exception, or an error on the first page. An error on a later page leaves True.
+    ''' an exception or an error.
     ''' </summary>
     Public Function PushImagePageObjectsToDB(ByVal imgPageList As List(Of CImagePage)) As Boolean
         Dim res As Boolean = False
@@ -66,12 +69,14 @@ Public Class CAppDBData
                     m_AppObj.UpdateImageDataTable(img.DBID, img.AppName, CInt(img.ImagePageNumber), img.Description, img.ImageFile, img.DeckID, err)
                 End If
                 If Not err.Equals(String.Empty) Then
+                    res = False
                     Exit For
                 Else
                     res = True
                 End If
             Next
         Catch ex As Exception
+            res = False
         End Try
         Return res
 
