@@ -30,11 +30,14 @@ Public Class CConnectDB
 
     ''' <summary>
     ''' Closes the reader and the connection so the next query can open it again. If the query
-    ''' fails, the reader is Nothing and HasRows throws.
+    ''' fails, the reader is Nothing and False is returned.
     ''' </summary>
     Public Function CheckImageByAppname(ByVal appName As String) As Boolean
         Dim res As Boolean
         Dim dataReader As SqlDataReader = GetDBImageData(appName)
+        If dataReader Is Nothing Then
+            Return False
+        End If
         res = dataReader.HasRows
         dataReader.Close()
         m_DBConn.Close()
@@ -91,6 +94,7 @@ Public Class CConnectDB
             End If
         Catch ex As Exception
             err = err & ":" & ex.Message
+            If m_DBConn IsNot Nothing Then m_DBConn.Close()
         End Try
     End Sub
 
@@ -123,7 +127,6 @@ Public Class CConnectDB
         Dim cmd As SqlCommand
         Dim rowsAffected As Integer = 0
         Dim sqlCmd As String
-        Dim res As Integer
         Try
             sqlCmd = "UPDATE ImageData SET Description = @desc, name = @imageFile, deckID = @deckID WHERE ImageDataID = @ImageDataID"
             cmd = New SqlCommand()
@@ -147,8 +150,9 @@ Public Class CConnectDB
             m_DBConn.Close()
         Catch ex As Exception
             err = "CConnectDB::UpdateDataToDB - " & ex.Message
+            If m_DBConn IsNot Nothing Then m_DBConn.Close()
         End Try
-        Return res
+        Return rowsAffected
     End Function
 
     Private Function InsertScreenInfoToDB(ByVal imageFile As String, ByVal appName As String, ByVal desc As String, ByVal byteArray() As Byte, ByVal deckID As String, ByVal stepNum As Integer, ByRef err As String) As Integer
@@ -176,7 +180,7 @@ Public Class CConnectDB
             param.Value = desc
             cmd.Parameters.Add(param)
             param = New SqlParameter("@byteArray", SqlDbType.VarBinary)
-            param.Value = byteArray
+            param.Value = If(CObj(byteArray), DBNull.Value)
             cmd.Parameters.Add(param)
             param = New SqlParameter("@deckID", SqlDbType.VarChar)
             param.Value = deckID
@@ -188,6 +192,7 @@ Public Class CConnectDB
             m_DBConn.Close()
         Catch ex As Exception
             err = "CConnectDB::InsertDataToDB - " & ex.Message
+            If m_DBConn IsNot Nothing Then m_DBConn.Close()
         End Try
         Return rowsAffected
     End Function
