@@ -91,14 +91,13 @@ Public Class CIndex
     End Function
 
     ''' <summary>
-    ''' Compares against SourceDeckID.DeckID and returns the first hit or Nothing. A sample with no
-    ''' SourceDeckID throws here.
+    ''' Compares against SampleID and returns the first hit or Nothing.
     ''' </summary>
     Private Function GetSample(ByVal srchString As String) As Modified_TruSEQ_DNA_Library_PrepMacros.vbproj.CSample
         Dim sampleObj As CSample = Nothing
         For Each rs As CSample In m_SampleInfo
 
-            If rs.SourceDeckID.DeckID = srchString Then
+            If rs.SampleID = srchString Then
                 sampleObj = rs
                 Exit For
             End If
