@@ -65,12 +65,14 @@ Public Class CPlates
         '--------------------------------------------------------------------------------------------
 
         ' USE LATE BINDING INSTEAD OF STRONG BINDING FOR EXCEL COM object:
-        Dim workBook As Object = excelApplication.Workbooks().Open(workBookName)
+        Dim workBook As Object = Nothing
+        Dim plateNumber As String = String.Empty
+        Try
+        workBook = excelApplication.Workbooks().Open(workBookName)
         workBook.Activate()
         Dim workSheets As Object
         workSheets = workBook.Sheets()
         Dim currentSheet As Object
-        Dim plateNumber As String = String.Empty
         Dim FoundNumberOfReagent As Integer 'Added For Nano MDA
 
         ' Cleared so repeated calls don't accumulate plates.
@@ -129,6 +131,7 @@ Public Class CPlates
                         isShowSimplePlateInfo = False
                     End Try
 
+                    CurReagent = Nothing
                     ' Sheet columns 2 to 13 map to StartColumn 1 to 12.
                     For j As Integer = PlateCols To PlateRows Step 1
                         Dim value As String
@@ -138,7 +141,7 @@ Public Class CPlates
                         NewReagent.StartColumn = (j - 1)
 
                         'Added for Slide
-                        If CurReagentName = value Then
+                        If CurReagent IsNot Nothing AndAlso CurReagentName = value Then
                             NewReagent.IsSpanMultiColumns = True
                             CurReagent.IsSpanMultiColumns = True
                         End If
@@ -203,9 +206,12 @@ Public Class CPlates
             End If
         Next i
 
-        workBook.Close()
+        Finally
+        If workBook IsNot Nothing Then workBook.Close()
         excelApplication.Quit()
         excelApplication = Nothing
+        System.Threading.Thread.CurrentThread.CurrentCulture = CurCulture
+        End Try
 
 
         'release workBook COM object.

@@ -43,8 +43,9 @@ Public Class WorkbookMacroTests
     End Sub
 
     ''' <summary>A reagent plate at deck P4: Buffer over columns 1-2 (8 wells), Enzyme in column 3 (4 wells).</summary>
-    Private Shared Function LayoutWorkbook() As String
-        Dim cells As New List(Of Object) From {1, 2, "Plate1", 2, 4, 12, 3, 4, 8, 4, 4, 96, 6, 1, "Reagent Plate", 7, 1, "Position: P4", 8, 2, "Buffer", 8, 3, "Buffer", 8, 4, "Enzyme"}
+    Private Shared Function LayoutWorkbook(Optional firstReagent As String = "Buffer") As String
+        Dim cells As New List(Of Object) From {1, 2, "Plate1", 2, 4, 12, 3, 4, 8, 4, 4, 96, 6, 1, "Reagent Plate", 7, 1, "Position: P4", 8, 3, "Buffer", 8, 4, "Enzyme"}
+        If firstReagent IsNot Nothing Then cells.AddRange({8, 2, firstReagent})
         For r As Integer = 10 To 17
             cells.AddRange({r, 2, "50 ul", r, 3, "50 ul"})
             If r < 14 Then cells.AddRange({r, 4, 20})
@@ -55,20 +56,27 @@ Public Class WorkbookMacroTests
     <Fact>
     Public Sub PlateLayoutWorkbookGivesReagentRowsAndColumns()
         Dim run As New AddInHost
-        run.Maestro.SetGlobalVariableValue("g_ExcelWorkBook", LayoutWorkbook())
         run.Maestro.SetGlobalVariableValue("g_ExcelWorkSheet", "Layout")
-        run.Maestro.SetGlobalVariableValue("g_IsShowSimplePlateInfo", False)
         Dim reagents As New List(Of String)
-        RunOnUi(Sub()
-                    Using script As New DialogScript
-                        script.Answer("frmPlates", Sub(f)
-                                                       reagents.AddRange(From c In f.Controls.Find("LblReagentName", True) Where c.Text <> "" Select c.Text)
-                                                       Press(f, "btnOK")
-                                                   End Sub)
-                        run.Run("ReadExcelSpreadSheet")
-                        Assert.Equal(0, script.Pending)
-                    End Using
-                End Sub)
+        Dim readLayout = Sub(book As String)
+                             run.Maestro.SetGlobalVariableValue("g_ExcelWorkBook", book)
+                             run.Maestro.SetGlobalVariableValue("g_IsShowSimplePlateInfo", False)
+                             reagents.Clear()
+                             RunOnUi(Sub()
+                                         Using script As New DialogScript
+                                             script.Answer("frmPlates", Sub(f)
+                                                                            reagents.AddRange(From c In f.Controls.Find("LblReagentName", True) Where c.Text <> "" Select c.Text)
+                                                                            Press(f, "btnOK")
+                                                                        End Sub)
+                                             run.Run("ReadExcelSpreadSheet")
+                                             Assert.Equal(0, script.Pending)
+                                         End Using
+                                     End Sub)
+                         End Sub
+        ' a plate whose first column holds no reagent
+        readLayout(LayoutWorkbook(Nothing))
+        Assert.Equal({"BUFFER", "ENZYME"}, reagents)
+        readLayout(LayoutWorkbook())
         Assert.Equal({"BUFFER", "BUFFER", "ENZYME"}, reagents)
         Assert.Equal(False, run.Global_("g_ApplicationAborted"))
         Assert.Equal(12, CInt(run.Global_("g_NumberOfColumnsToProcess")))
