@@ -41,6 +41,7 @@ Public Class CReadBarcode
         destinationWellColList = New List(Of Integer)
         barcodeIndexList = New List(Of Integer)
         Dim indexOneToOneMap = False
+        Dim keptCount As Integer = 0
 
 
         index = New CIndex()
@@ -94,40 +95,41 @@ Public Class CReadBarcode
 
                     ' Stays True only while every kept sample's index source well has the same row
                     ' and column as its destination well.
-                    If sampleCount = 1 Then
+                    If keptCount = 0 Then
                         indexOneToOneMap = (sourceCol = col) And (sourceRow = row)
                     Else
                         indexOneToOneMap = indexOneToOneMap And ((sourceCol = col) And (sourceRow = row))
                     End If
 
                     index.AddSample(sample)
-
-                    ' Reset so one sample's values never carry into the next SampleMap element.
-                    sampleWell = String.Empty
-                    barcodeIndex = String.Empty
-                    barcodeIndex1 = 0
-                    sampleCount += 1
+                    keptCount += 1
 
                 End If
+
+                ' Reset so one sample's values never carry into the next SampleMap element.
+                sampleWell = String.Empty
+                barcodeIndex = String.Empty
+                barcodeIndex1 = 0
+                sampleCount += 1
             End If
         End While
 
         reader.Close()
         index.IsOneToOneMap = indexOneToOneMap
 
-        ' These lists are never Nothing here. If no sample was kept they are empty, and indexing
-        ' element 0 throws.
-        If Not sourceWellColList Is Nothing Then
+        ' These lists are never Nothing here. If no sample was kept they are empty, and the
+        ' column and index values are left unset.
+        If sourceWellColList.Count > 0 Then
             sourceWellColList.Sort()
             index.SourceWellColumnStart = sourceWellColList(0)
         End If
 
-        If Not destinationWellColList Is Nothing Then
+        If destinationWellColList.Count > 0 Then
             destinationWellColList.Sort()
             index.DestinationWellColumnStart = destinationWellColList(0)
         End If
 
-        If Not barcodeIndexList Is Nothing Then
+        If barcodeIndexList.Count > 0 Then
             ' After sorting, the last entry is the maximum and the first is the minimum, e.g.
             ' indexes 12, 3, 7 give Min 3 and Max 12.
             barcodeIndexList.Sort()
