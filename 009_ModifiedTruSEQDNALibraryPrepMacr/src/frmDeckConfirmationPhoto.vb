@@ -53,7 +53,10 @@ Public Class frmDeckConfirmationPhoto
         Catch ex
             ' The abort flag is set again here so the run is still flagged if the first attempt
             ' threw.
-            _maestro.SetGlobalVariableValue("g_ApplicationAborted", True)
+            Try
+                _maestro.SetGlobalVariableValue("g_ApplicationAborted", True)
+            Catch
+            End Try
             _maestro.RaiseErrorFromVSTA(-9999, "Deck Layout Confirmation Form", "Unable to write to global variables:  g_NumberOfColumnsToProcess or g_IsAdapterPreBroadcast")
             Me.Hide()
             Me.Close()
@@ -72,6 +75,14 @@ Public Class frmDeckConfirmationPhoto
         ' Add any initialization after the InitializeComponent() call.
         LoadPhoto()
 
+    End Sub
+
+    Private Sub frmDeckConfirmationPhoto_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If PictureBox1.Image IsNot Nothing Then
+            Dim img As Image = PictureBox1.Image
+            PictureBox1.Image = Nothing
+            img.Dispose()
+        End If
     End Sub
 
 End Class
