@@ -321,17 +321,22 @@ Friend Class frmDeckLayout
         If (File.Exists(ImageFilePath)) Then
             PictBox.Image = DeckUtils.ReplaceImage(PictBox.Image, ImageFilePath)
             If _DeckPopulation.DeckList(_MajorStep).DeckLayoutList.ContainsKey(deckPosition) Then
-                Dim FillWell As Graphics = Graphics.FromImage(PictBox.Image)
+                Using FillWell As Graphics = Graphics.FromImage(PictBox.Image)
                 If (_DeckPopulation.DeckList(_MajorStep).DeckLayoutList(deckPosition).NumberOfStackedConsumables > 1) Then
                     Dim NumberText As String = CStr(_DeckPopulation.DeckList(_MajorStep).DeckLayoutList(deckPosition).NumberOfStackedConsumables)
                     ' Only stacks of more than one show a count; a single consumable shows its
                     ' image alone.
-                    FillWell.DrawString(NumberText, New System.Drawing.Font("Microsoft Sans Serif", 55, FontStyle.Regular), Brushes.DarkOrange, 43.0F, 8.0F)
+                    Using NumberFont As New System.Drawing.Font("Microsoft Sans Serif", 55, FontStyle.Regular)
+                        FillWell.DrawString(NumberText, NumberFont, Brushes.DarkOrange, 43.0F, 8.0F)
+                    End Using
                 End If
                 If _DeckPopulation.DeckList(_MajorStep).DeckLayoutList(deckPosition).Lid Then
                     Dim LidTxt As String = "Lid"
-                    FillWell.DrawString(LidTxt, New System.Drawing.Font("Microsoft Sans Serif", 30, FontStyle.Bold), Brushes.DarkOrange, 90.0F, 2.0F)
+                    Using LidFont As New System.Drawing.Font("Microsoft Sans Serif", 30, FontStyle.Bold)
+                        FillWell.DrawString(LidTxt, LidFont, Brushes.DarkOrange, 90.0F, 2.0F)
+                    End Using
                 End If
+                End Using
             End If
         Else
             '*****
@@ -590,9 +595,10 @@ Friend Class frmDeckLayout
             Dim Position As Integer = GetNext(_DeckPosition, Direction)
             ' The loop ends only once it reaches a position listed in DeckLayoutList. Up and Down
             ' only visit the four positions of the starting column, while Left and Right visit all
-            ' 24. A column with no listed position therefore never satisfies the loop.
+            ' 24. If the search comes back to the starting position, the selection stays as it is.
             While (Not DetermineIfValidPosition(Position))
                 Position = GetNext(Position, Direction)
+                If Position = _DeckPosition Then Exit Sub
             End While
             ' Position is 0-based here, but PrepDeckLocationInfoAndDisplay takes the 1-based
             ' number, so add 1.
