@@ -27,13 +27,16 @@ Public Class CAppDBData
         Dim dr As SqlDataReader
 
         dr = m_AppObj.GetFileFromDB(appName)
-        ' Column 5 of the returned row must hold the file bytes; a DBNull or non-binary value
-        ' makes this cast throw.
-        byteFile = CType(dr.GetValue(5), Byte())
-        dr.Close()
-        ' The reader and connection are released before the disk write, so a failing write leaves
-        ' no connection open.
-        CloseDBConnection()
+        Try
+            ' Column 5 of the returned row must hold the file bytes; a DBNull or non-binary value
+            ' makes this cast throw.
+            byteFile = CType(dr.GetValue(5), Byte())
+        Finally
+            dr.Close()
+            ' The reader and connection are released before the disk write, so a failing write leaves
+            ' no connection open.
+            CloseDBConnection()
+        End Try
 
         ByteToFile(fileName, byteFile)
 
@@ -77,6 +80,7 @@ Public Class CAppDBData
                 End If
                 ' Processing stops at the first page whose update reports error text.
                 If strError.Equals(String.Empty) = False Then
+                    bolRes = False
                     Exit While
                 End If
 
@@ -85,6 +89,7 @@ Public Class CAppDBData
 
 
         Catch ex As Exception
+            bolRes = False
 
         End Try
 
