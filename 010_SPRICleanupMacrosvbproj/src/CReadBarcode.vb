@@ -37,6 +37,7 @@ Public Class CReadBarcode
         Dim samp As CSample
 
         Dim isOneToOneMap As Boolean
+        Dim keptCount As Integer = 0
 
         Dim indexInfo As CIndex
 
@@ -71,8 +72,8 @@ Public Class CReadBarcode
             If xmlNodeReader.Name.ToString().Equals("index_name") Then
                 indexName = xmlNodeReader.ReadString().Trim()
             End If
-            ' Entries are matched by name as SampleMap1, SampleMap2 and so on, and i advances only
-            ' when an entry is kept.
+            ' Entries are matched by name as SampleMap1, SampleMap2 and so on, and i advances at
+            ' the end of each entry, whether or not it is kept.
             If xmlNodeReader.Name.ToString().Equals(sampleIDString & i) And _
                 xmlNodeReader.NodeType.ToString().Equals("EndElement") Then
 
@@ -102,21 +103,22 @@ Public Class CReadBarcode
 
                     ' The map counts as one to one only if every kept sample has the same row and
                     ' column in source and destination. With no kept samples it stays False.
-                    If (i = 1) Then
+                    If (keptCount = 0) Then
                         isOneToOneMap = (startColumn = colCount And startRow = rowcount)
                     Else
                         isOneToOneMap = isOneToOneMap And (startColumn = colCount And startRow = rowcount)
                     End If
 
                     indexInfo.AddSample(samp)
-
-                    ' These are reset so that a later entry with a missing field does not take
-                    ' this entry's values.
-                    destWellID = String.Empty
-                    indexName = String.Empty
-                    indexID = 0
-                    i = i + 1
+                    keptCount = keptCount + 1
                 End If
+
+                ' These are reset so that a later entry with a missing field does not take
+                ' this entry's values.
+                destWellID = String.Empty
+                indexName = String.Empty
+                indexID = 0
+                i = i + 1
 
             End If
 
