@@ -124,8 +124,7 @@ Public Class CSample
 #Region "IComparable Members"
 
     ''' <summary>
-    ''' Sorts in ascending order of ConcentrationVolume. It never returns 0: equal volumes give 1 in
-    ''' both directions, so tied samples have no fixed order after sorting.
+    ''' Sorts in ascending order of ConcentrationVolume. Equal volumes give 0.
     ''' </summary>
     Public Function CompareTo(ByVal x As Object) As Integer Implements System.IComparable.CompareTo
         ' The argument must be a CSample. Any other type throws InvalidCastException here, and
@@ -136,6 +135,8 @@ Public Class CSample
         ' before x.
         If xObj.ConcentrationVolume > Me.ConcentrationVolume Then
             Return -1
+        ElseIf xObj.ConcentrationVolume.Equals(Me.ConcentrationVolume) Then
+            Return 0
         Else
             Return 1
         End If

@@ -132,8 +132,8 @@ Public Class CSample
     End Property
 
     ''' <summary>
-    ''' Orders samples by ConcentrationVolume, smallest first. Equal volumes return 1, so two
-    ''' samples never compare as equal, and a NaN volume also returns 1.
+    ''' Orders samples by ConcentrationVolume, smallest first. Equal volumes return 0, and a NaN
+    ''' volume compared with a number returns 1.
     ''' </summary>
     Public Function CompareTo(ByVal x As Object) As Integer Implements IComparable.CompareTo
         ' An argument that is not a CSample throws InvalidCastException here, and Nothing throws
@@ -141,6 +141,8 @@ Public Class CSample
         Dim xCast As CSample = CType(x, CSample)
         If xCast.ConcentrationVolume > Me.ConcentrationVolume Then
             Return -1
+        ElseIf xCast.ConcentrationVolume.Equals(Me.ConcentrationVolume) Then
+            Return 0
         Else
             Return 1
         End If
