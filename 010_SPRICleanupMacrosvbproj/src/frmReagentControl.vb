@@ -4,9 +4,10 @@ Public Class frmReagentControl
 
     Private m_ReagentName As String
     Private m_ColNumber As Integer
-    Private m_VolPerWell As Integer
+    Private m_VolPerWell As Double
     Private m_VolPerWellRemain As Integer
     Private m_VolPerWellList As List(Of Double)
+    Private m_ButtonBackColors As New Dictionary(Of Control, Color)
 
     Public Sub New()
         ' This call is required by the Windows Form Designer.
@@ -100,7 +101,13 @@ Public Class frmReagentControl
             If TypeOf ctrl Is Button Then
                 ' if the button label is blank then set the button backcolor to gray
                 If ctrl.Text.Equals(String.Empty) Or ctrl.Text Is Nothing Then
+                    If Not m_ButtonBackColors.ContainsKey(ctrl) Then
+                        m_ButtonBackColors(ctrl) = ctrl.BackColor
+                    End If
                     ctrl.BackColor = Color.Gray
+                ElseIf m_ButtonBackColors.ContainsKey(ctrl) Then
+                    ctrl.BackColor = m_ButtonBackColors(ctrl)
+                    m_ButtonBackColors.Remove(ctrl)
                 End If
             End If
         Next
