@@ -80,39 +80,39 @@ Friend Class frmConsumable
         If Not bResult Then
             Err.Raise(1025, , "Please specify consumable's name")
         End If
-        If txtDimensions(10).Visible Then
-            If CDbl(txtDimensions(10).Text) <= 0 Then
+        If txtDimensions(c_iReservoirInsideLengthIndex).Visible Then
+            If CDbl(txtDimensions(c_iReservoirInsideLengthIndex).Text) <= 0 Then
                 Err.Raise(1026, , "Please specify all values")
             End If
         End If
-        If txtDimensions(9).Visible Then
-            If CDbl(txtDimensions(9).Text) <= 0 Then
+        If txtDimensions(c_iReservoirInsideWidthIndex).Visible Then
+            If CDbl(txtDimensions(c_iReservoirInsideWidthIndex).Text) <= 0 Then
                 Err.Raise(1026, , "Please specify all values")
             End If
         End If
-        If txtDimensions(8).Visible Then
-            If CDbl(txtDimensions(8).Text) <= 0 Then
+        If txtDimensions(c_iWellHeightIndex).Visible Then
+            If CDbl(txtDimensions(c_iWellHeightIndex).Text) <= 0 Then
                 Err.Raise(1026, , "Please specify all values")
             End If
         End If
-        If txtDimensions(7).Visible Then
+        If txtDimensions(c_iWellDiameterIndex).Visible Then
             ' The diameter must exceed 0.01, not just 0.
-            If CDbl(txtDimensions(7).Text) <= 0.01 Then
+            If CDbl(txtDimensions(c_iWellDiameterIndex).Text) <= 0.01 Then
                 Err.Raise(1026, , "Please specify all values")
             End If
         End If
-        If txtDimensions(0).Visible Then
-            If CDbl(txtDimensions(0).Text) <= 0 Then
+        If txtDimensions(c_iLengthIndex).Visible Then
+            If CDbl(txtDimensions(c_iLengthIndex).Text) <= 0 Then
                 Err.Raise(1026, , "Please specify all values")
             End If
         End If
-        If txtDimensions(1).Visible Then
-            If CDbl(txtDimensions(1).Text) <= 0 Then
+        If txtDimensions(c_iWidthIndex).Visible Then
+            If CDbl(txtDimensions(c_iWidthIndex).Text) <= 0 Then
                 Err.Raise(1026, , "Please specify all values")
             End If
         End If
-        If txtDimensions(2).Visible Then
-            If CDbl(txtDimensions(2).Text) <= 0 Then
+        If txtDimensions(c_iHeightIndex).Visible Then
+            If CDbl(txtDimensions(c_iHeightIndex).Text) <= 0 Then
                 Err.Raise(1026, , "Please specify all values")
             End If
         End If
@@ -122,10 +122,10 @@ Friend Class frmConsumable
             ' For a reservoir, the saved well diameter is the mean of inside length and width,
             ' e.g. 72 and 8 give 40. Otherwise both reservoir boxes copy the diameter so the saved
             ' fields agree.
-            txtDimensions(7).Text = CStr((CSng(txtDimensions(10).Text) + CSng(txtDimensions(9).Text)) / 2)
+            txtDimensions(c_iWellDiameterIndex).Text = CStr((CSng(txtDimensions(c_iReservoirInsideLengthIndex).Text) + CSng(txtDimensions(c_iReservoirInsideWidthIndex).Text)) / 2)
         Else
-            txtDimensions(10).Text = txtDimensions(7).Text
-            txtDimensions(9).Text = txtDimensions(7).Text
+            txtDimensions(c_iReservoirInsideLengthIndex).Text = txtDimensions(c_iWellDiameterIndex).Text
+            txtDimensions(c_iReservoirInsideWidthIndex).Text = txtDimensions(c_iWellDiameterIndex).Text
         End If
 
         ' This runs after the sync above, so the reservoir boxes are never empty here. Boxes 0 to
@@ -152,14 +152,14 @@ Friend Class frmConsumable
         On Error GoTo ErrHandler
         Dim fHeight As Single
         ' Height comes from box 8, stored as rWellsDepth, for both wells and reservoirs.
-        fHeight = CSng(txtDimensions(8).Text)
+        fHeight = CSng(txtDimensions(c_iWellHeightIndex).Text)
         ' Do we want the total volume for this reservoir?
         If CSng(cboDensity.Text) = 1 Then
             ' If yes, compute volume and dVdH for this reservoir
             Dim width As Single
-            width = CSng(txtDimensions(9).Text)
+            width = CSng(txtDimensions(c_iReservoirInsideWidthIndex).Text)
             Dim length As Single
-            length = CSng(txtDimensions(10).Text)
+            length = CSng(txtDimensions(c_iReservoirInsideLengthIndex).Text)
             Call Calculate_Volume_and_dVdH_forReservoir((width), (length), fHeight, fVolume, fdVdH)
             ' The reservoir volume is divided by 1000 for the label captioned in ml. The well
             ' labels below are written on this path too.
@@ -168,7 +168,7 @@ Friend Class frmConsumable
         Else
             ' No? compute volume and dVdH for one of wells on this consumable
             Dim fDiameter As Single
-            fDiameter = CSng(txtDimensions(7).Text)
+            fDiameter = CSng(txtDimensions(c_iWellDiameterIndex).Text)
             ' Use different method for each kind of well
             Select Case LCase(cboBottomShape.Text)
                 ' Bottom and well shape names are matched in lower case, so the database names
@@ -291,19 +291,19 @@ ErrHandler:
             TxtChangeComment.Text = rstSelConsumable.Item("Comment").ToString
             bSource = CBool(rstSelConsumable.Item("bSource").ToString)
             bDestination = CBool(rstSelConsumable.Item("bDestination").ToString)
-            txtDimensions(0).Text = rstSelConsumable.Item("rLength").ToString
-            txtDimensions(1).Text = rstSelConsumable.Item("rWidth").ToString
-            txtDimensions(2).Text = rstSelConsumable.Item("rHeight").ToString
-            txtDimensions(3).Text = rstSelConsumable.Item("rT2StackingHeight").ToString
-            txtDimensions(4).Text = rstSelConsumable.Item("rT2StackingOffset").ToString
-            txtDimensions(7).Text = rstSelConsumable.Item("rWellsDiameter").ToString
-            txtDimensions(8).Text = rstSelConsumable.Item("rWellsDepth").ToString
-            txtDimensions(5).Text = rstSelConsumable.Item("rColumnOffset").ToString
-            txtDimensions(6).Text = rstSelConsumable.Item("rRowOffset").ToString
+            txtDimensions(c_iLengthIndex).Text = rstSelConsumable.Item("rLength").ToString
+            txtDimensions(c_iWidthIndex).Text = rstSelConsumable.Item("rWidth").ToString
+            txtDimensions(c_iHeightIndex).Text = rstSelConsumable.Item("rHeight").ToString
+            txtDimensions(c_iT2StackingHeightIndex).Text = rstSelConsumable.Item("rT2StackingHeight").ToString
+            txtDimensions(c_iT2StackingOffsetIndex).Text = rstSelConsumable.Item("rT2StackingOffset").ToString
+            txtDimensions(c_iWellDiameterIndex).Text = rstSelConsumable.Item("rWellsDiameter").ToString
+            txtDimensions(c_iWellHeightIndex).Text = rstSelConsumable.Item("rWellsDepth").ToString
+            txtDimensions(c_iColumnOffsetIndex).Text = rstSelConsumable.Item("rColumnOffset").ToString
+            txtDimensions(c_iRowOffsetIndex).Text = rstSelConsumable.Item("rRowOffset").ToString
 
-            txtDimensions(12).Text = rstSelConsumable.Item("rTopLength").ToString
-            txtDimensions(13).Text = rstSelConsumable.Item("rTopWidth").ToString
-            txtDimensions(11).Text = rstSelConsumable.Item("rTopHeight").ToString
+            txtDimensions(c_iTopLengthIndex).Text = rstSelConsumable.Item("rTopLength").ToString
+            txtDimensions(c_iTopWidthIndex).Text = rstSelConsumable.Item("rTopWidth").ToString
+            txtDimensions(c_iTopHeightIndex).Text = rstSelConsumable.Item("rTopHeight").ToString
 
             ' The combo texts are set a second time because the handlers fired by the first pass
             ' force the bottom shape to flat and, for the first density row, the wells shape to
@@ -435,7 +435,7 @@ ErrHandler:
             ' the volume outputs.
             imgBottomShape.Image = imglstBottomContour.Images(LCase("Tip Box"))
             lblDiameter.Visible = False
-            txtDimensions(7).Visible = False
+            txtDimensions(c_iWellDiameterIndex).Visible = False
             lblHeight.Text = "Tip Height (mm)"
             Label(18).Visible = False
             Label(21).Visible = False
@@ -443,7 +443,7 @@ ErrHandler:
             lbldVdHFactor.Visible = False
         Else
             lblDiameter.Visible = True
-            txtDimensions(7).Visible = True
+            txtDimensions(c_iWellDiameterIndex).Visible = True
             lblHeight.Text = "Well Height (mm)"
             Label(18).Visible = True
             Label(21).Visible = True
@@ -456,14 +456,14 @@ ErrHandler:
             End If
             ' Category defaults fill length, width and height only for fields not marked edited.
             If bHeightEdited = False Then
-                txtDimensions(2).Text = Format(rsTmpCategories.Item("rDefaultHeight"), c_sDimensionsFormat)
+                txtDimensions(c_iHeightIndex).Text = Format(rsTmpCategories.Item("rDefaultHeight"), c_sDimensionsFormat)
             End If
             If bWidthEdited = False Then
-                txtDimensions(1).Text = Format(rsTmpCategories.Item("rDefaultWidth"), c_sDimensionsFormat)
+                txtDimensions(c_iWidthIndex).Text = Format(rsTmpCategories.Item("rDefaultWidth"), c_sDimensionsFormat)
             End If
 
             If bLengthEdited = False Then
-                txtDimensions(0).Text = Format(rsTmpCategories.Item("rDefaultLength"), c_sDimensionsFormat)
+                txtDimensions(c_iLengthIndex).Text = Format(rsTmpCategories.Item("rDefaultLength"), c_sDimensionsFormat)
             End If
         End If
 
@@ -479,10 +479,10 @@ ErrHandler:
             cboBottomShape.Enabled = False
 
             cboBottomShape.Text = "flat"
-            txtDimensions(7).Visible = False
-            txtDimensions(5).Visible = False
-            txtDimensions(6).Visible = False
-            txtDimensions(8).Visible = False
+            txtDimensions(c_iWellDiameterIndex).Visible = False
+            txtDimensions(c_iColumnOffsetIndex).Visible = False
+            txtDimensions(c_iRowOffsetIndex).Visible = False
+            txtDimensions(c_iWellHeightIndex).Visible = False
             cboWellsShape.Visible = False
             cboBottomShape.Visible = False
 
@@ -502,10 +502,10 @@ ErrHandler:
             cboBottomShape.Enabled = True
 
             cboBottomShape.Text = "flat"
-            txtDimensions(7).Visible = True
-            txtDimensions(5).Visible = True
-            txtDimensions(6).Visible = True
-            txtDimensions(8).Visible = True
+            txtDimensions(c_iWellDiameterIndex).Visible = True
+            txtDimensions(c_iColumnOffsetIndex).Visible = True
+            txtDimensions(c_iRowOffsetIndex).Visible = True
+            txtDimensions(c_iWellHeightIndex).Visible = True
             cboWellsShape.Visible = True
             cboBottomShape.Visible = True
 
@@ -542,10 +542,10 @@ ErrHandler:
         lblColumnPitch.Text = Format(rsTmpDensities.Item("rColumnPitch"), c_sDimensionsFormat)
         ' Offsets take density defaults only while the user has not typed in them.
         If bRowOffsetEdited = False Then
-            txtDimensions(6).Text = Format(rsTmpDensities.Item("rDefaultRowOffset"), c_sDimensionsFormat)
+            txtDimensions(c_iRowOffsetIndex).Text = Format(rsTmpDensities.Item("rDefaultRowOffset"), c_sDimensionsFormat)
         End If
         If bColumnOffsetEdited = False Then
-            txtDimensions(5).Text = Format(rsTmpDensities.Item("rDefaultcolumnOffset"), c_sDimensionsFormat)
+            txtDimensions(c_iColumnOffsetIndex).Text = Format(rsTmpDensities.Item("rDefaultcolumnOffset"), c_sDimensionsFormat)
         End If
         ' If density = 1, then set default values for wells shapes and bottom shapes
         If cboDensity.SelectedIndex = 0 Then
@@ -560,7 +560,7 @@ ErrHandler:
             ' because Check_Entry_Complete derives the diameter from reservoir length and width.
             cboWellsShape.Text = "square"
             cboBottomShape.Text = "flat"
-            txtDimensions(7).Visible = False
+            txtDimensions(c_iWellDiameterIndex).Visible = False
             ' Tip boxes of density 1 hide the reservoir dimension frame.
             If cboCategory.Text = "Tip Box" Then
                 FrameReservoir(1).Visible = False
@@ -572,11 +572,11 @@ ErrHandler:
             FrameReservoir(1).Visible = False
             cboWellsShape.Enabled = True
             cboBottomShape.Enabled = True
-            txtDimensions(7).Visible = True
+            txtDimensions(c_iWellDiameterIndex).Visible = True
             If cboCategory.Text = "Tip Box" Then
-                txtDimensions(7).Visible = False
+                txtDimensions(c_iWellDiameterIndex).Visible = False
             Else
-                txtDimensions(7).Visible = True
+                txtDimensions(c_iWellDiameterIndex).Visible = True
             End If
         End If
         cboDensity.Tag = rsTmpDensities.Item("ConsumableDensityID").ToString
@@ -627,12 +627,12 @@ ErrHandler:
                 ' (5), width (1) before length (0), reservoir width (9) before length (10), and
                 ' top width (13), length (12) and height (11) come last. CheckState = 1 means
                 ' Checked.
-                Call istDBInterface.Insert_Consumable((txtName.Text), (txtDescription.Text), (cboCategory.Tag), (cboDensity.Tag), (cboBottomShape.Tag), (cboWellsShape.Tag), (cboManufacturer.Tag), (chkReadOnly.CheckState = 1), (txtDimensions(6).Text), (txtDimensions(5).Text), (txtDimensions(1).Text), (txtDimensions(0).Text), (txtDimensions(2).Text), (txtDimensions(7).Text), (txtDimensions(8).Text), (txtPartNumber.Text), (txtDimensions(3).Text), (txtDimensions(4).Text), (txtDimensions(9).Text), (txtDimensions(10).Text), (istMainForm.sUser), CStr(Now), (TxtChangeComment.Text), (chkSource.CheckState = 1), (chkDestination.CheckState = 1), CSng(txtDimensions(13).Text), CSng(txtDimensions(12).Text), CSng(txtDimensions(11).Text))
+                Call istDBInterface.Insert_Consumable((txtName.Text), (txtDescription.Text), (cboCategory.Tag), (cboDensity.Tag), (cboBottomShape.Tag), (cboWellsShape.Tag), (cboManufacturer.Tag), (chkReadOnly.CheckState = 1), (txtDimensions(c_iRowOffsetIndex).Text), (txtDimensions(c_iColumnOffsetIndex).Text), (txtDimensions(c_iWidthIndex).Text), (txtDimensions(c_iLengthIndex).Text), (txtDimensions(c_iHeightIndex).Text), (txtDimensions(c_iWellDiameterIndex).Text), (txtDimensions(c_iWellHeightIndex).Text), (txtPartNumber.Text), (txtDimensions(c_iT2StackingHeightIndex).Text), (txtDimensions(c_iT2StackingOffsetIndex).Text), (txtDimensions(c_iReservoirInsideWidthIndex).Text), (txtDimensions(c_iReservoirInsideLengthIndex).Text), (istMainForm.sUser), CStr(Now), (TxtChangeComment.Text), (chkSource.CheckState = 1), (chkDestination.CheckState = 1), CSng(txtDimensions(c_iTopWidthIndex).Text), CSng(txtDimensions(c_iTopLengthIndex).Text), CSng(txtDimensions(c_iTopHeightIndex).Text))
             Case enuShowMode.EditConsumable
 
                 ' Edits are keyed by lblUID, and the name loaded at open is passed alongside the
                 ' edited one.
-                Call istDBInterface.Update_Consumable((lblUID.Text), (txtName.Text), (txtDescription.Text), (cboCategory.Tag), (cboDensity.Tag), (cboBottomShape.Tag), (cboWellsShape.Tag), (cboManufacturer.Tag), (chkReadOnly.CheckState = 1), (txtDimensions(6).Text), (txtDimensions(5).Text), (txtDimensions(1).Text), (txtDimensions(0).Text), (txtDimensions(2).Text), (txtDimensions(7).Text), (txtDimensions(8).Text), (txtPartNumber.Text), (txtDimensions(3).Text), (txtDimensions(4).Text), (txtDimensions(9).Text), (txtDimensions(10).Text), (istMainForm.sUser), CStr(Now), (TxtChangeComment.Text), (chkSource.CheckState = 1), (chkDestination.CheckState = 1), CSng(txtDimensions(13).Text), CSng(txtDimensions(12).Text), CSng(txtDimensions(11).Text), sOriginalConsumableName)
+                Call istDBInterface.Update_Consumable((lblUID.Text), (txtName.Text), (txtDescription.Text), (cboCategory.Tag), (cboDensity.Tag), (cboBottomShape.Tag), (cboWellsShape.Tag), (cboManufacturer.Tag), (chkReadOnly.CheckState = 1), (txtDimensions(c_iRowOffsetIndex).Text), (txtDimensions(c_iColumnOffsetIndex).Text), (txtDimensions(c_iWidthIndex).Text), (txtDimensions(c_iLengthIndex).Text), (txtDimensions(c_iHeightIndex).Text), (txtDimensions(c_iWellDiameterIndex).Text), (txtDimensions(c_iWellHeightIndex).Text), (txtPartNumber.Text), (txtDimensions(c_iT2StackingHeightIndex).Text), (txtDimensions(c_iT2StackingOffsetIndex).Text), (txtDimensions(c_iReservoirInsideWidthIndex).Text), (txtDimensions(c_iReservoirInsideLengthIndex).Text), (istMainForm.sUser), CStr(Now), (TxtChangeComment.Text), (chkSource.CheckState = 1), (chkDestination.CheckState = 1), CSng(txtDimensions(c_iTopWidthIndex).Text), CSng(txtDimensions(c_iTopLengthIndex).Text), CSng(txtDimensions(c_iTopHeightIndex).Text), sOriginalConsumableName)
                 'Changes made for name change functionality
         End Select
 
@@ -664,7 +664,7 @@ err_Handler:
         If FrameReservoir(0).Visible Then
             Select Case Index
                 Case 7
-                    txtDimensions(8).Focus()
+                    txtDimensions(c_iWellHeightIndex).Focus()
             End Select
         End If
     End Sub
