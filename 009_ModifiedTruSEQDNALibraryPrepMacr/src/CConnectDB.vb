@@ -104,10 +104,9 @@ Public Class CConnectDB
     ''' </summary>
     Private Function ExecuteSQLReaderCommand(ByVal commandText As String, ByRef err As String, ByVal ParamArray parameters() As SqlParameter) As SqlDataReader
         Dim cmd As SqlCommand
-        Dim conn As SqlConnection
         Dim dataReader As SqlDataReader = Nothing
         Try
-            conn = OpenSQLDBConn()
+            OpenSQLDBConn()
             cmd = m_DBConn.CreateCommand()
             cmd.CommandType = CommandType.Text
             cmd.Connection = m_DBConn
@@ -129,7 +128,6 @@ Public Class CConnectDB
         Dim sqlCmd As String
         Try
             sqlCmd = "UPDATE ImageData SET Description = @desc, name = @imageFile, deckID = @deckID WHERE ImageDataID = @ImageDataID"
-            cmd = New SqlCommand()
             cmd = m_DBConn.CreateCommand()
             cmd.Connection = m_DBConn
             cmd.CommandText = sqlCmd
@@ -162,7 +160,6 @@ Public Class CConnectDB
         Dim sqlCmd As String
         Try
             sqlCmd = "INSERT INTO ImageData (ImageDataID, Name, ApplicationName, Description, Data, DeckID, PageNo) VALUES ( @ImageDataID, @imagePath, @appName, @desc, @byteArray, @deckID, @stepNum)"
-            cmd = New SqlCommand()
             cmd = m_DBConn.CreateCommand()
             cmd.Connection = m_DBConn
             cmd.CommandText = sqlCmd

@@ -615,9 +615,7 @@ Friend Class frmDeckLayout
     ''' consumables.
     ''' </summary>
     Private Function DetermineIfValidPosition(ByVal Position As Integer) As Boolean
-        Dim Result As Boolean = False
-        Result = _DeckPopulation.DeckList(_MajorStep).DeckLayoutList.ContainsKey(Position)
-        If Result Then Return True Else Return False
+        Return _DeckPopulation.DeckList(_MajorStep).DeckLayoutList.ContainsKey(Position)
     End Function
 
     ''' <summary>
