@@ -487,18 +487,13 @@ Friend Class clsDBInterface
                 sLoginName = DEFAULT_USERNAME
                 sLoginPassword = DEFAULT_PASSWORD
                 sDbname = DEFAULT_DSNNAME
-                cnConsumables.ConnectionString = "Persist Security Info=False;Integrated Security=false;Data Source=" & sServername & _
-                                ";Initial Catalog=" & sDbname & ";User Id=" & sLoginName & _
-                                ";Password=" & sLoginPassword & ";"
-                cnConsumables.Open()
-            Else
-                ' assume no integrated security
-                sConnection = "Persist Security Info=False;Integrated Security=false;Data Source=" & sServername & _
-                                ";Initial Catalog=" & sDbname & ";User Id=" & sLoginName & _
-                                ";Password=" & sLoginPassword & ";"
-                cnConsumables.ConnectionString = sConnection
-                cnConsumables.Open()
             End If
+            ' assume no integrated security
+            sConnection = "Persist Security Info=False;Integrated Security=false;Data Source=" & sServername & _
+                            ";Initial Catalog=" & sDbname & ";User Id=" & sLoginName & _
+                            ";Password=" & sLoginPassword & ";"
+            cnConsumables.ConnectionString = sConnection
+            cnConsumables.Open()
 
         Catch ex As Exception
             ' ex.Source and ex.Message are copied into the text, so the cause is visible even

@@ -28,7 +28,7 @@ Public Class ConsumablesApiTests
         Assert.True(accessories(2).TopClearanceNeeded)
         Assert.Equal(1.0F, accessories(2).RearSkirt)
 
-        ' with no login stored, the built-in account opens the database (the key named as 003 names it: Mono keeps values per path string)
+        ' with no login stored, the built-in account opens the database (key path spelled as 003 reads it: Mono caches values per path string)
         Using login As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\SECURE\DalroVia\Consumables\Database\", True)
             Dim name As Object = login.GetValue("LoginName"), password As Object = login.GetValue("Password")
             login.DeleteValue("LoginName")

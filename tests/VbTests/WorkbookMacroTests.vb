@@ -57,10 +57,10 @@ Public Class WorkbookMacroTests
     Public Sub PlateLayoutWorkbookGivesReagentRowsAndColumns()
         Dim run As New AddInHost
         run.Maestro.SetGlobalVariableValue("g_ExcelWorkSheet", "Layout")
+        run.Maestro.SetGlobalVariableValue("g_IsShowSimplePlateInfo", False)
         Dim reagents As New List(Of String)
         Dim readLayout = Sub(book As String)
                              run.Maestro.SetGlobalVariableValue("g_ExcelWorkBook", book)
-                             run.Maestro.SetGlobalVariableValue("g_IsShowSimplePlateInfo", False)
                              reagents.Clear()
                              RunOnUi(Sub()
                                          Using script As New DialogScript
