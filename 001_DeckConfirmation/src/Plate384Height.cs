@@ -25,8 +25,7 @@ namespace DeckConfirmation
 
             Emgu.CV.Image<Emgu.CV.Structure.Bgr, Byte> frame = null;
 
-            // As in SunkenDeck, a missing Vision384HeightImage.bmp leaves frame null for
-            // CalcHeight.
+            // A missing Vision384HeightImage.bmp leaves frame null, and Run then gives 0.
             if (_valueClass.DiagnosticInputFromFiles)
             {
                 // Read the file from the disk.
@@ -53,6 +52,10 @@ namespace DeckConfirmation
             }
 
             _hD = new HeightDiagnose();
+            if (frame == null)
+            {
+                return 0;
+            }
             return CalcHeight(frame);
         }
 
@@ -78,8 +81,9 @@ namespace DeckConfirmation
             DoHoughLineProcessing(imgGray, ref left, ref right);
 
             int distance = 0;
-            // Edges stay 0 when the Hough transform found no lines, and an edge line at x 0 also
-            // lands here. The message box blocks until it is dismissed, and the result is then 0.
+            // Edges stay 0 when the Hough transform found no lines, the right edge is 0 when no
+            // line lies inside the border strip, and an edge line at x 0 also lands here. The
+            // message box blocks until it is dismissed, and the result is then 0.
             if (left == 0 || right == 0)
             {
                 System.Windows.Forms.MessageBox.Show("Error in CalcHeight(), edges not found. Camera positioning or cropping is off.");
@@ -144,7 +148,8 @@ namespace DeckConfirmation
         /// Edges are left unchanged when no lines are found. Only vertical lines at least 100 long
         /// count, and only P1.X is used as the position. The left edge is the smallest x below
         /// 1000. The right edge is the largest x more than 30 pixels inside the right border. With
-        /// no qualifying line an index stays 0, so that edge falls back to the first line found.
+        /// no qualifying line the left index stays 0, so that edge falls back to the first line
+        /// found, and the right edge is 0.
         /// </summary>
         private void DoHoughLineProcessing(Emgu.CV.Image<Emgu.CV.Structure.Gray, Byte> canny2, ref int leftEdge, ref int rightEdge)
         {
@@ -204,7 +209,7 @@ namespace DeckConfirmation
                 ctr++;
             }
             leftEdge = HoughLines[indexLeftEdge].P1.X;
-            rightEdge = HoughLines[indexRightEdge].P1.X;
+            rightEdge = highestRight;
         }
 
         /// <summary>

@@ -50,6 +50,12 @@ namespace CsTests
             height.Init(new ValueClass());
             Assert.Equal(expected, height.Run(true, 99, null));
             Assert.InRange(height.getDiagnose().distance, edgeDistance - 2, edgeDistance + 2);
+
+            // replaying saved frames from a folder that lacks the height frame measures nothing
+            string folder = System.IO.Path.Combine(System.IO.Path.GetTempPath(), System.Guid.NewGuid().ToString("N"));
+            System.IO.Directory.CreateDirectory(folder);
+            height.Init(new ValueClass { DiagnosticInputFromFiles = true, DiagnosticFileFolder = folder + System.IO.Path.DirectorySeparatorChar });
+            Assert.Equal(0, height.Run(true, 99, null));
         }
     
         [Fact]

@@ -196,6 +196,22 @@ Public Class VisionMacroTests
         run.Maestro.SetGlobalVariableValue("g_VisionDeckLocation", "C2")
         run.Run("VisionSetCurrentDeckLocationAndConsumable", "VisionHeight", "VisionStoreHeight")
         Assert.Equal(("2,2", False), Logged("Height", "C2"))
+        ' a stack so far right that its one edge lies in the border strip: the edges are not found, and that is shown
+        frame = Plain(Deck)
+        frame.Draw(New Rectangle(570, 0, 70, 480), Hole, -1)
+        UseFrame(frame)
+        Dim messages As New List(Of String)
+        RunOnUi(Sub()
+                    Using script As New DialogScript
+                        script.Answer("MessageBoxForm", Sub(m)
+                                                            messages.Add(MessageText(m))
+                                                            m.Close()
+                                                        End Sub)
+                        run.Run("VisionHeight")
+                        Assert.Equal(0, script.Pending)
+                    End Using
+                End Sub)
+        Assert.Contains("edges not found", Assert.Single(messages))
 
         ' a first reading is taken as it is, a later one is averaged with the stored one
         UseFrame(Plain(New Bgr(60, 120, 180)))
