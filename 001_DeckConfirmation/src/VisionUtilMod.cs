@@ -102,7 +102,7 @@ namespace DeckConfirmation
             }
         }
         
-        public void FileToByte(string fileName, byte[] byteArray)
+        public void FileToByte(string fileName, ref byte[] byteArray)
         {
             FileStream fs = System.IO.File.OpenRead(fileName);
             BinaryReader binaryReader = new BinaryReader(fs);
