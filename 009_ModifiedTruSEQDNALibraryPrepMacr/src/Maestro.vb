@@ -3185,7 +3185,7 @@ Public NotInheritable Class Maestro
         ' set precondation variables for the next macro phase
 
         '-------------------------------------------------------------------------------------------------------------------
-        If m_DeckInfoList(m_PickDeckID).IsConflict = True Or m_DeckInfoList(m_PickDeckID).NumStackedPlates = 0 Then
+        If pos.IsConflict = True Or pos.NumStackedPlates = 0 Then
             ' A conflicting or exhausted pick location is replaced by the first entry in the
             ' list's enumeration order that is in a reserved column (0 or 1), has no conflict and
             ' still holds plates.
