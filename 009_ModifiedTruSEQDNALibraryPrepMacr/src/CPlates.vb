@@ -77,6 +77,7 @@ Public Class CPlates
 
         ' Cleared so repeated calls don't accumulate plates.
         m_PlateList.Clear()
+        m_PlateMapList.Clear()
 
         'Find worksheet based on given sheet name parameter 
         'and use that as current worksheet. Must
@@ -194,8 +195,8 @@ Public Class CPlates
                         plateLayout.AddReagent(NewReagent)
                         wellList.Clear()
                     Next
-                    ' Plate names must be unique: the Hashtable Add below throws ArgumentException
-                    ' on a duplicate key, including one left from an earlier call.
+                    ' Plate names must be unique within the sheet: the Hashtable Add below throws
+                    ' ArgumentException on a duplicate key.
                     m_PlateList.Add(plateLayout)
                     
                     'Add NanoMDA PlateInfo into Hash Table for mapping with Plate Type
