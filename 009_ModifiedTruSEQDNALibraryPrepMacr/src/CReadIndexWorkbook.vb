@@ -15,8 +15,8 @@ Imports MaestroMacroHostLib
 Public Class CReadIndexWorkbook
 
     ''' <summary>
-    ''' Returns Nothing if the file is missing. If no sheet name matches, it returns an empty
-    ''' CIndex with default starts.
+    ''' Returns Nothing if the file is missing. If no sheet name matches, or no row has a positive
+    ''' index, it returns an empty CIndex with default starts.
     ''' </summary>
     Public Function ReadIndexWorkbook(ByVal workBookName As String, ByVal sheetName As String) As CIndex
 
@@ -133,18 +133,17 @@ Public Class CReadIndexWorkbook
 
         indexSet.IsOneToOneMap = isOneToOne
 
-        ' The lists are Nothing only when no sheet matched. If a sheet matched but no row had
-        ' a positive index, the lists are empty and Item(0) throws
-        ' ArgumentOutOfRangeException.
-        If Not IsNothing(colList) Then
+        ' The lists are Nothing when no sheet matched, and empty when no row had a positive
+        ' index; either way the starts and the barcode bounds keep their defaults of 0.
+        If Not IsNothing(colList) AndAlso colList.Count > 0 Then
             colList.Sort()
             indexSet.SourceWellColumnStart = colList.Item(0)
         End If
-        If Not IsNothing(rowList) Then
+        If Not IsNothing(rowList) AndAlso rowList.Count > 0 Then
             rowList.Sort()
             indexSet.DestinationWellColumnStart = rowList.Item(0)
         End If
-        If Not IsNothing(barcodeIndexList) Then
+        If Not IsNothing(barcodeIndexList) AndAlso barcodeIndexList.Count > 0 Then
             barcodeIndexList.Sort()
             ' After an ascending sort, the last entry is the largest index. Example: {12, 3,
             ' 7} gives a maximum of 12 and a minimum of 3.

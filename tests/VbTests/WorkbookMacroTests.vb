@@ -132,6 +132,12 @@ Public Class WorkbookMacroTests
         run.Run("SetAspirateDispenseColumn", "GetRowColOffsetFor384WellPlate")
         Assert.Equal((2, 1, 9), (CInt(run.Local_("l_DispenseCol")), CInt(run.Local_("l_AspirateCol")), CInt(run.Local_("l_Column"))))
         Assert.Empty(run.Maestro.Errors)
+
+        ' a sheet without a positive index number is the unreadable index sheet the operator is told to check
+        book = Workbooks.Write(New Dictionary(Of String, Dictionary(Of (Integer, Integer), Object)) From {{"Index", Sheet(4, 1, "A2", 4, 2, 0, 5, 1, "B2", 5, 2, "none")}})
+        run.Maestro.SetGlobalVariableValue("g_ExcelWorkBook", book)
+        run.Run("ReadDNABarcodeIndex")
+        Assert.Contains("g_IndexWorkSheet", Assert.Single(run.Maestro.Errors).Description)
     End Sub
 
     <Fact>
