@@ -45,15 +45,13 @@ namespace CsTests
         {
             Image<Bgr, byte> frame = VisionSupport.Plain(Deck);
             frame.Draw(new Rectangle(105, 90, edgeDistance, 250), Hole, -1);
-            VisionSupport.UseFrames(frame);
+            string folder = VisionSupport.UseFrames(frame);
             var height = new Plate384Height();
             height.Init(new ValueClass());
             Assert.Equal(expected, height.Run(true, 99, null));
             Assert.InRange(height.getDiagnose().distance, edgeDistance - 2, edgeDistance + 2);
 
-            // replaying saved frames from a folder that lacks the height frame measures nothing
-            string folder = System.IO.Path.Combine(System.IO.Path.GetTempPath(), System.Guid.NewGuid().ToString("N"));
-            System.IO.Directory.CreateDirectory(folder);
+            // replaying saved frames from the camera folder, which lacks the saved height frame, measures nothing
             height.Init(new ValueClass { DiagnosticInputFromFiles = true, DiagnosticFileFolder = folder + System.IO.Path.DirectorySeparatorChar });
             Assert.Equal(0, height.Run(true, 99, null));
         }
